@@ -1,0 +1,79 @@
+Namespace RadioFeed
+Partial Class FrmMain
+    Inherits BaseForm
+
+    Friend WithEvents MyTextBox3DBorder3 As RadioFeed.MyTextBox3DBorder
+
+    Friend WithEvents CheckBox14 As DMCheckBox
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents FileSystemWatcher1 As IO.FileSystemWatcher
+    Friend WithEvents Button16 As RadioFeed.DMButton
+    Friend WithEvents Label58 As RadioFeed.DMLabel
+    Friend WithEvents Label95 As RadioFeed.DMLabel
+    Friend WithEvents AudioControl3 As RadioFeed.AudioControl
+    Friend WithEvents Label501 As RadioFeed.DMLabel
+    Friend WithEvents ComboBox17 As RadioFeed.DMComboBox
+    Friend WithEvents CheckBox16 As DMCheckBox
+    Friend WithEvents TrackBar5 As RadioFeed.MyTrackBarAudioHortizontal
+    Friend WithEvents TrackBar6 As RadioFeed.MyTrackBarAudioHortizontal
+    Friend WithEvents AudioMeter5 As AudioMeterHort
+    Friend WithEvents AudioMeter6 As AudioMeterHort
+    Friend WithEvents TrackBar7 As RadioFeed.MyTrackBarAudioHortizontal
+    Friend WithEvents TrackBar8 As RadioFeed.MyTrackBarAudioHortizontal
+    Friend WithEvents AudioMeter7 As AudioMeterHort
+    Friend WithEvents AudioMeter8 As AudioMeterHort
+    Friend WithEvents Label103 As RadioFeed.DMLabel
+    Friend WithEvents Label104 As RadioFeed.DMLabel
+    Friend WithEvents Button18 As RadioFeed.DMButton
+    Friend WithEvents CheckBox19 As RadioFeed.DMCheckBox
+    Friend WithEvents Label105 As DMLabel
+    Friend WithEvents Button15 As RadioFeed.DMButton
+    Friend WithEvents Label109 As DMLabel
+    Friend WithEvents Light2 As Light
+    Friend WithEvents TabControl2 As DMTabControl
+    Friend WithEvents TabPage7 As TabPage
+    Friend WithEvents TabPage8 As TabPage
+    Friend WithEvents Button8 As DMButton
+    Friend WithEvents DataGridView10 As MyDataGridView
+    Friend WithEvents DataGridView7 As MyDataGridView
+    Friend WithEvents TextBox10 As DMTextBox
+    Friend WithEvents CheckBox2 As DMCheckBox
+    Friend WithEvents AudioScope1 As AudioScope
+    Friend WithEvents Label113 As DMLabel
+    Friend WithEvents Label25 As DMLabel
+    Friend WithEvents Label110 As DMLabel
+    Friend WithEvents AudioScope3 As AudioScope
+    Friend WithEvents TabPage9 As TabPage
+    Friend WithEvents AudioScope4 As AudioScope
+    Friend WithEvents Label108 As DMLabel
+    Friend WithEvents Label126 As DMLabel
+    Friend WithEvents Light3 As Light
+    Friend WithEvents Label128 As DMLabel
+    Friend WithEvents LinkLabel4 As DMLinkLabel
+    Friend WithEvents Button27 As DMButton
+    Friend WithEvents CheckBox24 As DMCheckBox
+    Friend WithEvents TextBox22 As DMTextBox
+    Friend WithEvents Label134 As DMLabel
+    Friend WithEvents Label111 As DMLabel
+    Friend WithEvents TextBox13 As DMTextBox
+    Friend WithEvents Label28 As DMLabel
+    Friend WithEvents Button6 As DMButton
+    Friend WithEvents TextBox12 As DMTextBox
+    Friend WithEvents Label27 As DMLabel
+    Friend WithEvents TextBox9 As DMTextBox
+    Friend WithEvents Label176 As DMLabel
+    Friend WithEvents Label23 As DMLabel
+    Friend WithEvents TextBox11 As DMTextBox
+    Friend WithEvents Label26 As DMLabel
+    Friend WithEvents Label129 As DMLabel
+    Friend WithEvents Label127 As DMLabel
+    Friend WithEvents Button17 As DMButton
+    Private WithEvents Light4 As Light
+    Friend WithEvents Label30 As DMLabel
+    Friend WithEvents Label68 As DMLabel
+    Friend WithEvents TrackBar14 As MyTrackBarAudioHortizontal
+    Friend WithEvents AudioScope2 As AudioScope
+    Friend WithEvents Button21 As DMButton
+    Friend WithEvents Button20 As DMButton
+End Class
+End Namespace
