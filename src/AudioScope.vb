@@ -39,6 +39,8 @@ Public Class AudioScope
     Private _ColorBlend As New ColorBlend
     Private _BarBrush As LinearGradientBrush
     Private _BrushBlend As Boolean = False
+    Private _ScaleAmplitude As Boolean = False
+    Private _FrequencyMarker As Integer
 
 
     Public Sub New()
@@ -170,7 +172,7 @@ Public Class AudioScope
 
         If channel Is Nothing Then Exit Sub
 
-        If Not Main.fMain.CheckBox3.Checked Then
+        If Not _ScaleAmplitude Then
             ' Fixed scale: ±32767 moves the trace ±_Yheight/2, e.g. ±18 px for _Yheight 36.
             _Yscale = _Yheight / 2 / 32767
         Else
@@ -242,7 +244,7 @@ Public Class AudioScope
         ' One drawn column per spectrum value, so the array covers the width less 4 px.
         Dim FFT_Length As Integer = _Width - 4
         Dim AbsoluteValues(FFT_Length - 1) As Double
-        Dim FrequencyDivider As Integer = Main.fMain.TrackBar14.Value - 1
+        Dim FrequencyDivider As Integer = _FrequencyMarker - 1
 
         Dim Centerline As Integer
         Dim channel() As Double
@@ -292,7 +294,7 @@ Public Class AudioScope
             End If
         Next _Xaxis
 
-        If Not Main.fMain.CheckBox3.Checked Then
+        If Not _ScaleAmplitude Then
             ' Fixed scale: a value of 149 reaches the full _Yheight.
             _Yscale = _Yheight / 149
         Else
@@ -337,7 +339,7 @@ Public Class AudioScope
 
         ' The red cursor and the two readouts are only shown in large size.
         If _LargeSize Then
-            ' The cursor column is TrackBar14.Value - 1.
+            ' The cursor column is FrequencyMarker - 1.
             g.DrawLine(New Pen(Color.Red), FrequencyDivider, Centerline - _Yheight, FrequencyDivider, Centerline - 1)
 
             If FrequencyDivider > -1 AndAlso FrequencyDivider < 516 Then
@@ -376,7 +378,7 @@ Public Class AudioScope
 
         Dim FFT_Length As Integer = _Width - 4
         Dim AbsoluteValues(FFT_Length - 1) As Double
-        Dim FrequencyDivider As Integer = Main.fMain.TrackBar14.Value - 1
+        Dim FrequencyDivider As Integer = _FrequencyMarker - 1
 
         Dim BarMultiplier As Integer
         Dim BarWidthSize As Integer
@@ -495,7 +497,7 @@ Public Class AudioScope
                 value = 0
             End If
 
-            If Not Main.fMain.CheckBox3.Checked Then
+            If Not _ScaleAmplitude Then
                 _Yscale = _Yheight / 149
                 _Yaxis = value * _Yscale
 
@@ -641,7 +643,7 @@ Public Class AudioScope
     ''' value(0) is the left channel and value(1) the right. The arrays are stored by reference and
     ''' scaled in place, so the caller's arrays change. A Nothing channel keeps its previous buffer.
     ''' </summary>
-    Public WriteOnly Property DrawGraph(ByVal SampleRate As Integer) As Double()()
+    Default Public WriteOnly Property DrawGraph(ByVal SampleRate As Integer) As Double()()
         Set(ByVal value As Double()())
             ' In mode 0 the input is ignored and the sample rate is not updated.
             If Main.ScopeMode = 0 Then Exit Property
@@ -775,6 +777,33 @@ Public Class AudioScope
         End Get
         Set(ByVal value As Boolean)
             _LargeSize = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' On, each view scales its traces to their own peak (auto-scale Y-axis); off, a fixed scale.
+    ''' </summary>
+    Public Property ScaleAmplitude() As Boolean
+        Get
+            Return _ScaleAmplitude
+        End Get
+        Set(ByVal value As Boolean)
+            _ScaleAmplitude = value
+            PictureBox1.Invalidate()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Column of the red frequency cursor plus one, drawn in large size only; 0 puts it out of
+    ''' sight.
+    ''' </summary>
+    Public Property FrequencyMarker() As Integer
+        Get
+            Return _FrequencyMarker
+        End Get
+        Set(ByVal value As Integer)
+            _FrequencyMarker = value
+            PictureBox1.Invalidate()
         End Set
     End Property
 

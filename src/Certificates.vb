@@ -491,7 +491,14 @@ Public Class Certificates
 
         Select Case Type1
             Case Type.RSA_2048, Type.RSA_3072, Type.RSA_4096
-                CreateSelfSigningCertRSA(Type1)
+                ' Mono has no CertificateRequest, so CreateSelfSigningCertRSA fails to compile at
+                ' this call, before its own Try; the failure is reported as that Try does.
+                Try
+                    CreateSelfSigningCertRSA(Type1)
+                Catch ex As TypeLoadException
+                    Log("Failed Acquiring Certificate 7-0", True)
+                    GetCertDetails()
+                End Try
         End Select
 
     End Sub
@@ -656,7 +663,7 @@ Public Class Certificates
         sb.AppendLine("-----END CERTIFICATE-----")
 
         ' Save
-        IO.File.WriteAllText(Filename, sb.ToString())
+        System.IO.File.WriteAllText(Filename, sb.ToString())
     End Sub
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Option Compare Text
 
 Imports System.Drawing
-Imports NAudio_1_7_3.Wave
+Imports NAudio.Wave
 
 ''' <summary>
 ''' Writes the clip to disk, reads it back into memory and plays it through DirectSound, blocking
@@ -47,7 +47,7 @@ Public Class PlayMP3_E
         System.IO.File.Delete(TempFile)
         System.IO.File.WriteAllBytes(TempFile, MP3Bytes)
 
-        Dim Player As IWavePlayer = New WaveOut
+        Dim Player As IWavePlayer = New NAudio.Wave.WaveOut
         Dim Reader As New AudioFileReader(TempFile)
         Player.Init(Reader)
         Player.Play()

@@ -13,7 +13,7 @@ Imports System.Security.Principal
 Imports System.Text.RegularExpressions
 
 Module Common_PS_RF
-    Public Sub Message(ByVal owner As IWin32Window, ByVal Message As String)
+    Public Sub Message(ByVal owner As IWin32Window, ByVal Message As String, Optional ByVal Unused As Boolean = False)
         If Message Is Nothing Then Exit Sub
         If owner Is Nothing Then owner = Main.fMain
 
@@ -342,7 +342,7 @@ Module Common_PS_RF
     Public Function IsInternetConnection() As Boolean
         Try
             Using WC As New MyWebClient
-                Using stream As IO.Stream = WC.OpenRead("https://www.google.com")
+                Using stream As IO.Stream = WC.OpenRead(Main.InternetCheckAddress)
                     Return True
                 End Using
             End Using

@@ -115,6 +115,12 @@ Public Class FrmAutoDetectIPScanners
             ' With ".255" appended below, this gives the limited broadcast 255.255.255.255.
             InterfaceNames = "255.255.255" ' Defaults to the most common
         End If
+        ' RF_SCANNER_DETECT_ADDRESS (e.g. 127.0.0.1) sends both rounds there instead of to the
+        ' broadcast addresses, at the scanner port RF_SCANNER_UDP_PORT when that is set; unset, the
+        ' broadcasts below go out as they are.
+        Dim DetectAddress As String = Environment.GetEnvironmentVariable("RF_SCANNER_DETECT_ADDRESS")
+        Dim DetectPort As Integer = PORT
+        If Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT")) Then DetectPort = CInt(Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT"))
         Dim sendbytes As Byte() = System.Text.Encoding.ASCII.GetBytes("SUS,UNIDEN,SCANNER" + Chr(13))
         Dim anyIP As New IPEndPoint(IPAddress.Any, PORT)
         Dim Client As UdpClient
@@ -133,7 +139,11 @@ Public Class FrmAutoDetectIPScanners
                 ' The receive loops below have no exit condition, so this 2000 ms timeout is what
                 ' ends each round: a round lasts until 2 seconds pass with no reply.
                 Client.Client.ReceiveTimeout = 2000
-                Client.Send(sendbytes, sendbytes.Length, InterfaceNames & ".255", PORT)
+                If String.IsNullOrEmpty(DetectAddress) Then
+                    Client.Send(sendbytes, sendbytes.Length, InterfaceNames & ".255", PORT)
+                Else
+                    Client.Send(sendbytes, sendbytes.Length, DetectAddress, DetectPort)
+                End If
                 Do
                     Dim ReturnData As String = System.Text.Encoding.ASCII.GetString(Client.Receive(anyIP)).Trim
                     If ReturnData.StartsWith("SUS,") Then
@@ -163,7 +173,11 @@ Public Class FrmAutoDetectIPScanners
                 ' The second round broadcasts to all local addresses. Scanners that already
                 ' answered the subnet broadcast are not added twice because UpdateGrid skips known
                 ' last octets.
-                Client.Send(sendbytes, sendbytes.Length, "255.255.255.255", PORT)
+                If String.IsNullOrEmpty(DetectAddress) Then
+                    Client.Send(sendbytes, sendbytes.Length, "255.255.255.255", PORT)
+                Else
+                    Client.Send(sendbytes, sendbytes.Length, DetectAddress, DetectPort)
+                End If
                 Do
                     Dim ReturnData As String = System.Text.Encoding.ASCII.GetString(Client.Receive(anyIP)).Trim
                     If ReturnData.StartsWith("SUS,") Then

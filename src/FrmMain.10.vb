@@ -848,4 +848,169 @@ Partial Public Class FrmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Saves every setting as one "[KEY]=value" line, in a fixed order, to
+    ''' &lt;ProgramDataFilesPath&gt;&lt;ProgramName&gt;.cfg, which ReadConfig and Sub New read back. Keys must
+    ''' stay unchanged for settings already saved to be found again. Lists are written as one line
+    ''' per item under the same key.
+    ''' </summary>
+    Private Sub WriteConfig()
+        ' Any statement that throws is skipped and the next one runs. A failing setting, such as a
+        ' tab control with no selected tab, is left out of the file while the rest is still saved.
+        On Error Resume Next
+        Dim mSB As New Text.StringBuilder
+        mSB.AppendLine(ProgramName & " CONFIGURATION FILE")
+        mSB.AppendLine(String.Empty)
+        mSB.AppendLine("[WINDOW STATE]=" & Me.WindowState.ToString())
+        ' A minimized or maximized window reports its restore bounds, so the normal place is kept.
+        Dim B As Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
+        mSB.AppendLine("[WINDOW BOUNDS]=" & B.Left & "," & B.Top & "," & B.Width & "," & B.Height)
+        ' An open graphs window saves its state only when it closes, which is after this.
+        If FrmGraphs1 IsNot Nothing Then FrmGraphsWindowState = FrmGraphs1.WindowState
+        mSB.AppendLine("[GRAPHS WINDOW STATE]=" & FrmGraphsWindowState.ToString())
+        mSB.AppendLine("[GRAPHS WINDOW BOUNDS]=" & FrmGraphsLocation.X & "," & FrmGraphsLocation.Y & "," & FrmGraphsSize.Width & "," & FrmGraphsSize.Height)
+        mSB.AppendLine("[PERFORMANCE GRAPHS]=" & Test_CheckBox2.Checked)
+        ' Booleans are written as the text True or False.
+        mSB.AppendLine("[MILITARY TIME]=" & CheckBox8.Checked)
+        mSB.AppendLine("[DATE FORMAT]=" & ComboBox25.Text)
+        mSB.AppendLine("[ALWAYS ON TOP]=" & CheckBox9.Checked)
+        mSB.AppendLine("[TAB INDEX]=" & Me.TabControl1.SelectedTab.Name)
+        mSB.AppendLine("[TAB INDEX2]=" & Me.TabControl2.SelectedTab.Name)
+        mSB.AppendLine("[TAB INDEX3]=" & Me.TabControl3.SelectedTab.Name)
+        mSB.AppendLine("[TAB INDEX4]=" & Me.DmTabControl1.SelectedTab.Name)
+        mSB.AppendLine("[MINIMIZE NOTIFICATION AREA]=" & CheckBox10.Checked)
+        mSB.AppendLine("[TEXT NOTIFICATION AREA]=" & CheckBox2.Checked)
+        mSB.AppendLine("[CLOSE PROMPT]=" & CheckBox11.Checked)
+        mSB.AppendLine("[DONT SHOW CLIENT CONNECTED MESSAGE]=" & CheckBox24.Checked)
+        mSB.AppendLine("[SCANNER DATA TO FILE]=" & CheckBox6.Checked)
+        mSB.AppendLine("[SHOW PASSWORDS]=" & CheckBox32.Checked)
+        mSB.AppendLine("[RSSI S-METER BARS]=" & CheckBox36.Checked)
+        mSB.AppendLine("[SYSTEM SITE NAMES]=" & ComboBox15.Text)
+        mSB.AppendLine("[START UP SOURCE CLIENT AUTO CONNECT]=" & CheckBox13.Checked)
+        mSB.AppendLine("[START UP WEB SERVER AUTO START]=" & CheckBox5.Checked)
+        mSB.AppendLine("[START UP WAIT FOR INTERNET CONNECTION]=" & CheckBox35.Checked)
+        mSB.AppendLine("[START UP DISPLAY CHECK]=" & CheckBox20.Checked)
+        mSB.AppendLine("[CHECK FOR NEWER VERSION]=" & CheckBox14.Checked)
+        mSB.AppendLine("[DARK MODE]=" & DarkModeMode)
+        mSB.AppendLine("[SELECTED ICON FILE NAME]=" & SelectedIcon)
+        mSB.AppendLine("[ICON COLOR]=" & ComboBox21.Text)
+        mSB.AppendLine("[SHOW ACTIVITY ICON]=" & CheckBox26.Checked)
+        mSB.AppendLine("[DISPLAY ACTIVITY COLOR]=" & ComboBox22.Text)
+        mSB.AppendLine("[CUSTOM CAPTION]=" & TextBox17.Text)
+        mSB.AppendLine("[SCANNER TYPE]=" & ComboBox11.Text)
+        mSB.AppendLine("[COMM PORT]=" & ComboBox12.Text)
+        mSB.AppendLine("[BAUD RATE]=" & ComboBox13.Text)
+        For Each S As String In URLDataList
+            mSB.AppendLine("[URL DATA]=" & S)
+        Next
+        For Each S As String In URLAudioList
+            mSB.AppendLine("[URL AUDIO]=" & S)
+        Next
+        mSB.AppendLine("[URL AUDIO GAIN]=" & URLAudioGain)
+        mSB.AppendLine("[URL AUDIO LOG]=" & URLAudioLog)
+        mSB.AppendLine("[URL AUDIO LOSS SHOW RESTART SCANNER]=" & URLAudioLossShowFrmRestartScanner)
+        For Each S As String In Test_ComboBox1.Items
+            mSB.AppendLine("[PROTOCOL COMMAND]=" & S)
+        Next
+        mSB.AppendLine("[GET MY IP ADDRESS]=" & GetMyIPAddress)
+        mSB.AppendLine("[INTERNET CHECK ADDRESS]=" & InternetCheckAddress)
+        mSB.AppendLine("[SOURCE CLIENT DEVICE ID]=" & WaveInIDSC)
+        mSB.AppendLine("[SOURCE CLIENT CHANNELS]=" & ChannelsSC)
+        mSB.AppendLine("[SOURCE CLIENT SAMPLESPERSEC]=" & SampleRateSC)
+        mSB.AppendLine("[SOURCE CLIENT MP3 BITRATE]=" & mp3BitRateSC)
+        mSB.AppendLine("[SOURCE CLIENT LEFT LINE LEVEL]=" & LeftLineInLevelSC)
+        mSB.AppendLine("[SOURCE CLIENT RIGHT LINE LEVEL]=" & RightLineInLevelSC)
+        mSB.AppendLine("[WEB SERVER DEVICE ID]=" & WaveInIDWS)
+        mSB.AppendLine("[WEB SERVER CHANNELS]=" & ChannelsWS)
+        mSB.AppendLine("[WEB SERVER SAMPLESPERSEC]=" & SampleRateWS)
+        mSB.AppendLine("[WEB SERVER MP3 BITRATE]=" & mp3BitRateWS)
+        mSB.AppendLine("[WEB SERVER LEFT LINE LEVEL]=" & LeftLineInLevelWS)
+        mSB.AppendLine("[WEB SERVER RIGHT LINE LEVEL]=" & RightLineInLevelWS)
+        mSB.AppendLine("[SOURCE CLIENT SERVER TYPE]=" & ComboBox1.Text)
+        mSB.AppendLine("[SOURCE CLIENT SERVER NAME]=" & TextBox1.Text)
+        mSB.AppendLine("[SOURCE CLIENT SERVER PORT]=" & TextBox2.Text)
+        mSB.AppendLine("[SOURCE CLIENT SERVER MOUNT]=" & TextBox3.Text)
+        mSB.AppendLine("[SOURCE CLIENT SERVER STREAM ID]=" & TextBox23.Text)
+        mSB.AppendLine("[SOURCE CLIENT SERVER PASSWORD]=" & TextBox4.Text)
+        mSB.AppendLine("[SOURCE CLIENT STREAM NAME]=" & TextBox5.Text)
+        mSB.AppendLine("[SOURCE CLIENT DESC]=" & TextBox6.Text)
+        mSB.AppendLine("[SOURCE CLIENT GENRE]=" & ComboBox2.Text)
+        mSB.AppendLine("[SOURCE CLIENT HOMEPAGE]=" & TextBox7.Text)
+        mSB.AppendLine("[SOURCE CLIENT AUTOSTART]=" & CheckBox1.Checked)
+        mSB.AppendLine("[SOURCE CLIENT METADATAINBAND]=" & MetadataInband)
+        mSB.AppendLine("[SOURCE CLIENT FEEDID]=" & Label22.Text)
+        mSB.AppendLine("[SOURCE CLIENT PEAK LISTENERS]=" & PeakListenersSC)
+        mSB.AppendLine("[WEB SERVER SERVERPORT]=" & TextBox8.Text)
+        mSB.AppendLine("[WEB SERVER MAXCONN]=" & TextBox10.Text)
+        mSB.AppendLine("[WEB SERVER WEBPAGE TITLE]=" & TextBox9.Text)
+        mSB.AppendLine("[WEB SERVER STREAM DESCRIPTION]=" & TextBox11.Text)
+        mSB.AppendLine("[WEB SERVER HOMEPAGE]=" & TextBox12.Text)
+        mSB.AppendLine("[WEB SERVER COMMENTS]=" & TextBox13.Text)
+        mSB.AppendLine("[WEB SERVER STREAM NAME]=" & TextBox22.Text)
+        mSB.AppendLine("[WEB SERVER HTML HEAD TITLE]=" & TextBox25.Text)
+        mSB.AppendLine("[WEB SERVER SERVE FOLDER]=" & Label112.Text)
+        mSB.AppendLine("[WEB SERVER ALWAYS SERVE STREAM DESCRIPTION]=" & CheckBox21.Checked)
+        mSB.AppendLine("[WEB SERVER PASSWORD PROTECT AUDIO]=" & TextBox14.Text)
+        mSB.AppendLine("[WEB SERVER SERVERPASSWORD]=" & TextBox21.Text)
+        mSB.AppendLine("[WEB SERVER ADMINPASSWORD]=" & TextBox20.Text)
+        mSB.AppendLine("[WEB SERVER HTTPS]=" & If(RadioButton22.Checked, 2, 1))
+        mSB.AppendLine("[WEB SERVER REDIRECT HTTP TO HTTPS]=" & CheckBox15.Checked)
+        ' If none of the three buttons is checked, this key is left out of the file.
+        If RadioButton23.Checked Then
+            mSB.AppendLine("[WEB SERVER CERTIFICATE TYPE]=" & 1)
+        ElseIf RadioButton24.Checked Then
+            mSB.AppendLine("[WEB SERVER CERTIFICATE TYPE]=" & 2)
+        ElseIf RadioButton25.Checked Then
+            mSB.AppendLine("[WEB SERVER CERTIFICATE TYPE]=" & 3)
+        End If
+        mSB.AppendLine("[LETS ENCRYPT DOMAIN]=" & TextBox27.Text)
+        mSB.AppendLine("[LETS ENCRYPT AUTO RENEWAL]=" & DmCheckBox1.Checked)
+        mSB.AppendLine("[USER CERTIFICATE PUBLIC KEY FILE]=" & MyTextBox3DBorder4.Text)
+        mSB.AppendLine("[USER CERTIFICATE PRIVATE KEY FILE]=" & MyTextBox3DBorder5.Text)
+        mSB.AppendLine("[USER CERTIFICATE PRIVATE KEY PASSWORD]=" & TextBox123.Text)
+        mSB.AppendLine("[SELF-SIGNED DOMAIN]=" & TextBox50.Text)
+        mSB.AppendLine("[WEB SERVER PEAK LISTENERS]=" & PeakListenersWS)
+        mSB.AppendLine("[METADATA SOURCE]=" & MetaDataSource)
+        mSB.AppendLine("[METADATA PROGRAM LOCATION]=" & MetaDataOtherProgramLocation)
+        mSB.AppendLine("[METADATA FILE NAME]=" & MetaDataFile)
+        mSB.AppendLine("[METADATA FILE OPTION]=" & ComboBox16.SelectedIndex)
+        ' A blank or whitespace-only format is saved as the word BLANK rather than an empty value,
+        ' so ReadConfig can tell it from a missing one.
+        If MetadataCustomFormat.Trim = String.Empty Then
+            mSB.AppendLine("[METADATA CUSTOM FORMAT]=" & "BLANK")
+        Else
+            mSB.AppendLine("[METADATA CUSTOM FORMAT]=" & MetadataCustomFormat)
+        End If
+        mSB.AppendLine("[METADATA SHOW SCANNING TAG]=" & MetaDataShowScanningTag)
+        mSB.AppendLine("[METADATA SCANNING TAG]=" & MetaDataScanningTag)
+        mSB.AppendLine("[METADATA REMOVE TEXT]=" & TextBox24.Text)
+        mSB.AppendLine("[LEFT SPEAKER OUT]=" & LeftSpeakerOut)
+        mSB.AppendLine("[RIGHT SPEAKER OUT]=" & RightSpeakerOut)
+        mSB.AppendLine("[AUDIO TEST SERVICE]=" & AudioTestService)
+        mSB.AppendLine("[AUDIO TEST TONE TYPE]=" & TestToneType)
+        mSB.AppendLine("[AUDIO TEST TONE LEVEL]=" & TestToneLevel)
+        mSB.AppendLine("[AUDIO TEST TONE FREQUENCY]=" & TestToneFrequency)
+        mSB.AppendLine("[AUDIO TEST AMPLIFY LEVEL]=" & TestAmplifyLevel)
+        mSB.AppendLine("[AUDIO MONITOR SOURCE]=" & MonitorSource)
+        mSB.AppendLine("[AUDIO MONITOR LONG LEVELS]=" & MonitorLongLevel)
+        mSB.AppendLine("[AUDIO MONITOR HOT LEVELS]=" & MonitorHotlevel)
+        mSB.AppendLine("[AUDIO MONITOR CLIPPING]=" & MonitorClipping)
+        mSB.AppendLine("[AUDIO MONITOR TIME]=" & MonitorTime)
+        mSB.AppendLine("[AUDIO METER MODE]=" & LevelMeters)
+        mSB.AppendLine("[AUDIO INDICATOR TEXT MODE]=" & LevelIndicators)
+        mSB.AppendLine("[AUDIO LOOPBACK]=" & CheckBox16.Checked)
+        mSB.AppendLine("[AUDIO CAPTURE TONE]=" & CheckBox17.Checked)
+        mSB.AppendLine("[PLAYBACK LEVEL MOVE TOGETHER]=" & CheckBox19.Checked)
+        mSB.AppendLine("[AUDIO SCOPE MODE]=" & ScopeMode)
+        ' Color.ToString gives "Color [Red]"; stripping the wrapper stores "Red".
+        mSB.AppendLine("[AUDIO SCOPE COLOR]=" & AudioScopeColor.ToString.Replace("Color [", String.Empty).Replace("]", String.Empty))
+        mSB.AppendLine("[SCALE AMPLITUDE]=" & CheckBox3.Checked)
+        mSB.AppendLine("[AUDIO SCOPE SHOW RED PEAK]=" & CheckBox4.Checked)
+        mSB.AppendLine("[AUDIO SCOPE FREQUENCY MARKER]=" & TrackBar14.Value)
+        For Each S As String In FiltersList
+            mSB.AppendLine("[NOTCH FILTERS]=" & S)
+        Next
+        IO.File.WriteAllText(ProgramDataFilesPath & ProgramName & ".cfg", mSB.ToString())
+    End Sub
+
 End Class

@@ -699,12 +699,14 @@ Partial Public Class FrmMain
 #Region "Get Data"
 
     ''' <summary>
-    ''' Finds Key only when a carriage return precedes it, so a key at the very start of Str1 is
-    ''' missed. Start counts from that CR. Example: "x" &amp; vbCr &amp; "FRQ01625500" with Key
-    ''' "FRQ", Start 4 and Length 8 finds the CR at 2 and returns "01625500".
+    ''' Finds Key at the start of a line: after a carriage return or at the very start of Str1
+    ''' (the reply to the first command of a poll), which counts as following a CR. Start counts
+    ''' from that CR. Example: "x" &amp; vbCr &amp; "FRQ01625500" with Key "FRQ", Start 4 and
+    ''' Length 8 finds the CR and returns "01625500".
     ''' </summary>
     Private Function GetData(Str1 As String, Key As String, Start As Integer, Length As Integer) As String
 
+        Str1 = vbCr & Str1
         Dim Position As Integer = InStr(Str1, vbCr & Key, CompareMethod.Text)
 
         If Position > 0 Then
@@ -722,6 +724,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function GetData(Str1 As String, Key As String, Start As Integer) As String
 
+        Str1 = vbCr & Str1
         Dim Position As Integer = InStr(Str1, vbCr & Key, CompareMethod.Text)
         Dim EndPosition As Integer = InStr(Position + 1, Str1, vbCr, CompareMethod.Text)
 

@@ -58,14 +58,14 @@ Partial Public Class FrmMain
     End Function
 
     ''' <summary>
-    ''' True means the line is kept. InStr is 1-based, so "= 1" means "starts with", and Option
-    ''' Compare Text makes these tests case-insensitive. For example, "Bank  3" returns False and
-    ''' "List  2" returns True. A line starting with "List  " is always True, whatever else it
-    ''' contains.
+    ''' True means the display shows no channel (scanning, searching, an empty ID, a bank, range or
+    ''' list name), so the poll counts as idle. InStr is 1-based, so "= 1" means "starts with", and
+    ''' Option Compare Text makes these tests case-insensitive. For example, "Bank  3" and "List  2"
+    ''' return True and "Ontario PD" returns False.
     ''' </summary>
     Private Function ActivityDetFilter_A(Instr1 As String) As Boolean
 
-        If (InStr(Instr1, "> SCANNING") <> 1 AndAlso InStr(Instr1, "> SEARCHING") <> 1 AndAlso InStr(Instr1, "> ID SCANNING") <> 1 AndAlso InStr(Instr1, "> ID SEARCHING") <> 1 AndAlso InStr(Instr1, "MOT ID:------") <> 1 AndAlso InStr(Instr1, "ACT ID:") <> 1 AndAlso InStr(Instr1, "Bank  ") <> 1 AndAlso InStr(Instr1, "Range ") <> 1) OrElse InStr(Instr1, "List  ") = 1 Then
+        If Not (InStr(Instr1, "> SCANNING") <> 1 AndAlso InStr(Instr1, "> SEARCHING") <> 1 AndAlso InStr(Instr1, "> ID SCANNING") <> 1 AndAlso InStr(Instr1, "> ID SEARCHING") <> 1 AndAlso InStr(Instr1, "MOT ID:------") <> 1 AndAlso InStr(Instr1, "ACT ID:") <> 1 AndAlso InStr(Instr1, "Bank  ") <> 1 AndAlso InStr(Instr1, "Range ") <> 1) OrElse InStr(Instr1, "List  ") = 1 Then
             Return True
         Else
             Return False
@@ -385,6 +385,7 @@ Partial Public Class FrmMain
     Public Sub New()
 
         Main.dmMain = Me
+        Main.fMain = Me
         Main.ProgramPath = Application.StartupPath
         ' A trailing backslash lets file names be appended directly.
         If Not Main.ProgramPath.EndsWith("\") Then Main.ProgramPath &= "\"

@@ -82,7 +82,7 @@ Partial Public Class FrmMain
             Button52.Visible = False
         End If
 
-        HardwareSigniture = PSS.a14()
+        HardwareSigniture = GetHardwareSigniture()
 
         AddHandler TimerGeneral.Elapsed, AddressOf TimerGeneralEvent 'keeps track of elapsed time
         AddHandler TimerGeneral1.Elapsed, AddressOf TimerGeneralEvent1 'keeps track of elapsed time
@@ -276,13 +276,15 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub FrmMain_Move(sender As System.Object, e As System.EventArgs) Handles Me.Move
+    Private Sub FrmMain_Move(sender As System.Object, e As System.EventArgs) Handles Me.Move, Me.Resize
         If Not Me Is Nothing Then
             If ProgramFinishedLoading Then
                 Select Case Me.WindowState
                     Case FormWindowState.Minimized
                         'minimized
-                        If CheckBox10.Checked = True Then
+                        ' Minimizing moves the window on Windows but only resizes it on Mono, and
+                        ' can raise both events; the first one hides the form, so it runs once.
+                        If CheckBox10.Checked = True AndAlso Visible Then
                             Me.Hide()
                             NotifyIcon1.Visible = True
                             ' NotifyIcon.Text throws in .NET Framework if longer than 63

@@ -29,9 +29,9 @@ Partial Public Class FrmMain
         A = HTTPDownloadString(PSS.a17("ppnirvnru/r.asr.w/:pth.osetercgoncopww/sth"), Nothing, Nothing).Split(CChar(","))
 
         ' Needs at least three fields. A reply of "x,y" gives A.Length = 2 and nothing happens.
-        ' Only when PSS.a15 returns True for VersionNumber and A(2) does UpdateGUI get code 34
+        ' Only when NewerVersion returns True for VersionNumber and A(2) does UpdateGUI get code 34
         ' with that version text.
-        If A IsNot Nothing AndAlso A.Length > 2 AndAlso PSS.a15(VersionNumber, A(2)) Then UpdateGUI(34, A(2))
+        If A IsNot Nothing AndAlso A.Length > 2 AndAlso NewerVersion(VersionNumber, A(2)) Then UpdateGUI(34, A(2))
 
         ThreadRunning_GetCurrentVersion = 0
 

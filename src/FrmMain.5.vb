@@ -229,13 +229,14 @@ Partial Public Class FrmMain
             _RadioType = RadioType.None
         End Try
 
-        ' Only None, BCD536HP and UBCD536PT keep URL (network) audio. Every other model moves URL
+        ' Only None and the models with a network link elsewhere in this form (BCD536HP, UBCD536PT,
+        ' SDS100, SDS200, SDS200E) keep URL (network) audio and data. Every other model moves URL
         ' capture, for both the local and the web server side, back to the primary capture device.
         ' It also disposes URLAudioClient1 and turns a "URL" serial selection into "NONE" with the
         ' port closed.
         Select Case _RadioType
 
-            Case RadioType.None, RadioType.BCD536HP, RadioType.UBCD536PT
+            Case RadioType.None, RadioType.BCD536HP, RadioType.UBCD536PT, RadioType.SDS100, RadioType.SDS200, RadioType.SDS200E
 
             Case Else
 
@@ -782,17 +783,16 @@ Partial Public Class FrmMain
 #Region "Button3_Click / Button7_Click - Reset Peak Listeners"
 
     ''' <summary>
-    ''' The counters are strings, so "already zero" means the text starts with "0", and then no
-    ''' prompt is shown. The dialog title comes from Button25.Text, not from this button.
+    ''' When the counter is already zero, no prompt is shown.
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
-        If PeakListenersSC.StartsWith("0") Then
+        If PeakListenersSC = 0 Then
             Exit Sub
         End If
 
-        If MyMessageBox.Show(Me, Button25.Text & vbCr & vbCr & "Are You Sure?", ProgramName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
-            PeakListenersSC = "0"
+        If MyMessageBox.Show(Me, Button3.Text & vbCr & vbCr & "Are You Sure?", ProgramName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
+            PeakListenersSC = 0
             Label20.Text = PeakListenersSC
         End If
 
@@ -803,12 +803,12 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
 
-        If PeakListenersWS.StartsWith("0") Then
+        If PeakListenersWS = 0 Then
             Exit Sub
         End If
 
         If MyMessageBox.Show(Me, Button7.Text & vbCr & vbCr & "Are You Sure?", ProgramName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
-            PeakListenersWS = "0"
+            PeakListenersWS = 0
             Label41.Text = PeakListenersWS
         End If
 

@@ -37,7 +37,7 @@ Partial Public Class FrmMain
         Try
             ' The whole response text from the public service is taken as the public address,
             ' without parsing or validation.
-            Dim PublicIPAddressresponse As String = Common_PS_RF.HTTPDownloadString("http://icanhazip.com/", Nothing, Nothing)
+            Dim PublicIPAddressresponse As String = Common_PS_RF.HTTPDownloadString(GetMyIPAddress, Nothing, Nothing)
 
             PublicIPAddress = PublicIPAddressresponse
 
@@ -90,8 +90,9 @@ Partial Public Class FrmMain
         TestToneFrequency = TrackBar13.Value
         ' CInt rounds halves to even. For 1225 Hz, 1225/50 = 24.5 rounds to 24, so the coarse
         ' position is 23. If that moves TrackBar10, its handler sets TestToneFrequency to a
-        ' multiple of 50 (here 1200) and writes it back to TrackBar13.
-        TrackBar10.Value = CInt(TestToneFrequency / 50) - 1 'Center Frequency
+        ' multiple of 50 (here 1200) and writes it back to TrackBar13. Below 26 Hz the position
+        ' would be -1, which the slider rejects, so it stays at 0.
+        TrackBar10.Value = Math.Max(0, CInt(TestToneFrequency / 50) - 1) 'Center Frequency
         Label99.Text = CStr(TestToneFrequency)
         Label122.Text = CStr(TestToneFrequency)
     End Sub
@@ -685,11 +686,18 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub Button51_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button51.Click
-        Process.Start("explorer.exe", ProgramPath)
+        ' As with the links, a failure to start the file manager is swallowed.
+        Try
+            Process.Start("explorer.exe", ProgramPath)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Button52_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button52.Click
-        Process.Start("explorer.exe", ProgramDataFilesPath)
+        Try
+            Process.Start("explorer.exe", ProgramDataFilesPath)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub ComboBox25_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox25.DropDownClosed
@@ -712,7 +720,10 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub LinkLabel5_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
-        System.Diagnostics.Process.Start("https://letsencrypt.org/")
+        Try
+            System.Diagnostics.Process.Start("https://letsencrypt.org/")
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Button65_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button65.Click

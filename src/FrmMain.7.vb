@@ -82,7 +82,7 @@ Partial Public Class FrmMain
                 Button6.Text = "Start"
                 ' The web server controls are enabled again even when no server instance existed.
                 EnableDisableWebServerControls(True)
-                Message(CStr(Data))
+                Message(Me, CStr(Data))
 
             Case 40 'DataGridView Rows Select Client WS
                 ' Rows are copied into a new list, so the caller gets its own collection and not
@@ -135,8 +135,13 @@ Partial Public Class FrmMain
                     Call WriteStatusGrids_Logging_Common(Send(0), Send(1))
                 End If
 
+            Case 52 'Balloon Tip
+                ' Data is a String array holding the title and the text.
+                Dim Tip As String() = TryCast(Data, String())
+                If Tip IsNot Nothing Then NotifyIcon1.ShowBalloonTip(0, Tip(0), Tip(1), ToolTipIcon.Warning)
+
             Case 99 'Message from other forms MSGBOX
-                Message(CStr(Data))
+                Message(Me, CStr(Data))
 
             Case 102 'Listener Peak
                 Label18.Text = CStr(Data)
@@ -420,7 +425,7 @@ Partial Public Class FrmMain
                 ' Errors during startup are not shown; the message box appears only after the
                 ' program has finished loading.
                 If ProgramFinishedLoading = True Then
-                    Message("Unable To Open Source Client Input Sound Device" & vbCr & vbCr & _
+                    Message(Me, "Unable To Open Source Client Input Sound Device" & vbCr & vbCr & _
                         "Reason: " & Err_ & vbCr & vbCr & _
                         "Input Desc: " & vbTab & WaveInIDSC & vbCr & _
                         "Input ID: " & vbTab & vbTab & CStr(WaveInDeviceID) & vbCr & _
@@ -519,7 +524,7 @@ Partial Public Class FrmMain
                 ClearControlsWS()
 
                 If ProgramFinishedLoading = True Then
-                    Message("Unable To Open Web Server Input Sound Device" & vbCr & vbCr & _
+                    Message(Me, "Unable To Open Web Server Input Sound Device" & vbCr & vbCr & _
                         "Reason: " & Err_ & vbCr & vbCr & _
                         "Input Desc: " & vbTab & WaveInIDWS & vbCr & _
                         "Input ID: " & vbTab & vbTab & CStr(WaveInDeviceID) & vbCr & _

@@ -698,8 +698,8 @@ Partial Public Class FrmMain
         If CheckBox35.Checked = True Then
             If CheckBox13.Checked = True OrElse CheckBox5.Checked = True Then 'SC AutoStart Or WS AutoStart
                 Dim pFrmSplash As New FrmSplash
+                ' Label5 stays visible: the loop below shows the waiting text in it.
                 pFrmSplash.Label4.Visible = False
-                pFrmSplash.Label5.Visible = False
                 pFrmSplash.Button1.Visible = False
                 pFrmSplash.Button2.Visible = False
                 pFrmSplash.Button3.Visible = False

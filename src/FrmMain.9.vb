@@ -286,21 +286,22 @@ Partial Public Class FrmMain
                     ' Non-numeric entries are matched against the channel name.
                     If IsNumericStr(p1) AndAlso p1.Contains(".") Then p1 = Format(Val(p1), "###0.0000")
                     If p2 = String.Empty Then
-                        ' Under Option Compare Text these = comparisons ignore case, so an entry
-                        ' "fire dispatch" matches channel "FIRE DISPATCH". The first matching
-                        ' entry wins, and Label128 shows the value that matched.
+                        ' Under Option Compare Text these comparisons ignore case, and names are
+                        ' matched with Like for the * and ? wildcards of the file header, so the
+                        ' entries "fire dispatch" and "fire*" match channel "FIRE DISPATCH". The
+                        ' first matching entry wins, and Label128 shows the value that matched.
                         If p1 = CurrentFreqLkOut Then
                             BroadcastLockoutFlagSC = True : Label128.Text = CurrentFreqLkOut : Exit For
-                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso p1 = ScannerData1.ChannelName Then
+                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso ScannerData1.ChannelName Like p1 Then
                             BroadcastLockoutFlagSC = True : Label128.Text = ScannerData1.ChannelName : Exit For
                         End If
                     Else
                         ' An entry that has a system part needs both the frequency or channel name
                         ' and the system name to match. It never matches while SystemName is
                         ' empty.
-                        If p1 = CurrentFreqLkOut AndAlso ScannerData1.SystemName <> String.Empty AndAlso p2 = ScannerData1.SystemName Then
+                        If p1 = CurrentFreqLkOut AndAlso ScannerData1.SystemName <> String.Empty AndAlso ScannerData1.SystemName Like p2 Then
                             BroadcastLockoutFlagSC = True : Label128.Text = CurrentFreqLkOut : Exit For
-                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso p1 = ScannerData1.ChannelName AndAlso ScannerData1.SystemName <> String.Empty AndAlso p2 = ScannerData1.SystemName Then
+                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso ScannerData1.ChannelName Like p1 AndAlso ScannerData1.SystemName <> String.Empty AndAlso ScannerData1.SystemName Like p2 Then
                             BroadcastLockoutFlagSC = True : Label128.Text = ScannerData1.ChannelName : Exit For
                         End If
                     End If
@@ -318,13 +319,13 @@ Partial Public Class FrmMain
                     If p2 = String.Empty Then
                         If p1 = CurrentFreqLkOut Then
                             BroadcastLockoutFlagWS = True : Label129.Text = CurrentFreqLkOut : Exit For
-                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso p1 = ScannerData1.ChannelName Then
+                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso ScannerData1.ChannelName Like p1 Then
                             BroadcastLockoutFlagWS = True : Label129.Text = ScannerData1.ChannelName : Exit For
                         End If
                     Else
-                        If p1 = CurrentFreqLkOut AndAlso ScannerData1.SystemName <> String.Empty AndAlso p2 = ScannerData1.SystemName Then
+                        If p1 = CurrentFreqLkOut AndAlso ScannerData1.SystemName <> String.Empty AndAlso ScannerData1.SystemName Like p2 Then
                             BroadcastLockoutFlagWS = True : Label129.Text = CurrentFreqLkOut : Exit For
-                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso p1 = ScannerData1.ChannelName AndAlso ScannerData1.SystemName <> String.Empty AndAlso p2 = ScannerData1.SystemName Then
+                        ElseIf ScannerData1.ChannelName <> String.Empty AndAlso ScannerData1.ChannelName Like p1 AndAlso ScannerData1.SystemName <> String.Empty AndAlso ScannerData1.SystemName Like p2 Then
                             BroadcastLockoutFlagWS = True : Label129.Text = ScannerData1.ChannelName : Exit For
                         End If
                     End If
@@ -521,6 +522,496 @@ Partial Public Class FrmMain
         ' Runs last, after activity was set above, so a filtered system and channel clears it for
         ' logging and lockout checks.
         If ActivityDetFilter_A(ScannerData1.SystemName & ScannerData1.ChannelName) Then ScannerData1.Activity = False
+
+    End Sub
+
+    ''' <summary>
+    ''' Sets every setting to a default first, then overrides each one found in
+    ''' &lt;ProgramDataFilesPath&gt;&lt;ProgramName&gt;.cfg, a file of "[KEY]=value" lines. A missing file, or a
+    ''' key that is absent from it, keeps its default. Settings kept in Main are set there and put
+    ''' into their controls later in Load (SetupAudioControl, SetupMetadata, ...); the other
+    ''' controls are set here. The saved COM port comes back through comPort, because Load refills
+    ''' ComboBox12 before it selects the port. [DARK MODE] is read again here, though Sub New has
+    ''' already applied it.
+    ''' </summary>
+    Private Sub ReadConfig(ByRef comPort As String)
+
+        ' Any statement that raises an error is skipped and loading goes on with the next
+        ' statement. For example, a CInt overflow on a huge number leaves that setting at its
+        ' default instead of stopping startup.
+        On Error Resume Next
+
+        ' These defaults must come before the file loop. The loop only overwrites values it finds,
+        ' so moving them below it would discard the saved settings.
+        CheckBox8.Checked = False
+        CheckBox9.Checked = False
+        CheckBox10.Checked = False
+        CheckBox2.Checked = True
+        CheckBox11.Checked = False
+        CheckBox24.Checked = False
+        CheckBox13.Checked = False
+        CheckBox5.Checked = False
+        CheckBox14.Checked = True
+        ComboBox21.Text = "Normal"
+        ComboBox22.Text = "Blue"
+        CheckBox26.Checked = True
+        Main.SelectedIcon = String.Empty
+        ComboBox15.SelectedIndex = 0
+        ComboBox25.Text = Main.MonthDayYearFormat
+
+        ComboBox11.Text = "None"
+        comPort = "None"
+        ComboBox13.Text = "115200"
+
+        ' Repeated keys are added to these lists, so they start empty.
+        Main.URLDataList.Clear()
+        Main.URLAudioList.Clear()
+        Main.FiltersList.Clear()
+
+        Main.WaveInIDSC = "Primary Sound Capture Device"
+        Main.ChannelsSC = "Mono"
+        Main.SampleRateSC = 22050
+        Main.mp3BitRateSC = 16
+        Main.LeftLineInLevelSC = 30
+        Main.RightLineInLevelSC = 30
+
+        Main.WaveInIDWS = "Primary Sound Capture Device"
+        Main.ChannelsWS = "Mono"
+        Main.SampleRateWS = 22050
+        Main.mp3BitRateWS = 16
+        Main.LeftLineInLevelWS = 30
+        Main.RightLineInLevelWS = 30
+
+        ComboBox1.Text = "Broadcastify"
+        TextBox3.Text = "/stream"
+        ComboBox2.Text = "Scanner"
+        CheckBox1.Checked = True
+        Main.MetadataInband = True
+        TextBox8.Text = "80"
+        TextBox10.Text = "20"
+        TextBox22.Text = "stream"
+        ' These are the radio buttons that stay selected when the file has no usable "HTTPS" or
+        ' "CERTIFICATE TYPE" value.
+        RadioButton21.Checked = True
+        RadioButton23.Checked = True
+
+        'metadata tab
+        Main.MetaDataSource = 4
+        Main.MetaDataFile = String.Empty
+        Main.MetadataCustomFormat = "%C"
+        Main.MetaDataShowScanningTag = True
+        Main.MetaDataScanningTag = "Scanning"
+        ComboBox16.SelectedIndex = 0
+
+        Main.LeftSpeakerOut = 30
+        Main.RightSpeakerOut = 30
+
+        'audio test
+        Main.AudioTestService = "Source Client"
+        Main.TestToneType = "Sine"
+        Main.TestToneLevel = -30
+        Main.TestToneFrequency = 1000
+        Main.TestAmplifyLevel = 0
+
+        'audio monitor
+        Main.MonitorSource = True
+        Main.MonitorLongLevel = True
+        Main.MonitorHotlevel = True
+        Main.MonitorClipping = True
+        Main.MonitorTime = 1
+
+        'audio meters
+        Main.LevelMeters = 1
+        Main.LevelIndicators = 1
+        Main.AudioLoopback = False
+        CheckBox17.Checked = False
+        CheckBox18.Checked = False
+        CheckBox19.Checked = False
+
+        Main.ScopeMode = 0
+        Main.AudioScopeColor = Color.LimeGreen
+        CheckBox3.Checked = False
+        CheckBox4.Checked = False
+
+        ' The graphs window opens at its designed size (client 344 x 411 plus the frame) until
+        ' it has been moved or sized.
+        Main.FrmGraphsSize = New Size(360, 450)
+
+        Dim IconColor As String = ComboBox21.Text
+        Dim ActivityColor As String = ComboBox22.Text
+        Dim FileName As String = Main.ProgramDataFilesPath & Main.ProgramName & ".cfg"
+
+        ' Without the file, nothing below the loop changes. The controls are still filled from the
+        ' defaults at the end.
+        If IO.File.Exists(FileName) Then
+
+            Dim pos As Integer = 0
+            Dim MultipleValuesPR() As String
+            Dim params As String
+
+            For Each line As String In IO.File.ReadAllLines(FileName)
+                ' Each line has the form "[NAME]=value". In "[BAUD RATE]=9600", pos is 11, the
+                ' name is Mid(line, 2, 9) = "BAUD RATE", and the value is Mid(line, 13) = "9600".
+                ' Only the first "]=" splits the line, so a value may itself contain "]=".
+                pos = InStr(line, "]=", CompareMethod.Text)
+                If pos > 1 Then
+                    params = Mid(line, pos + 2)
+
+                    ' Because of Option Compare Text, these name matches and the "True" tests
+                    ' below ignore case. For every boolean key only "True" gives True. Unknown
+                    ' names fall through with no effect.
+                    Select Case Mid(line, 2, pos - 2).Trim
+                        Case "WINDOW STATE"
+                            Select Case params
+                                Case "Normal"
+                                    Main.WindowState1 = FormWindowState.Normal
+                                Case "Minimized"
+                                    Main.WindowState1 = FormWindowState.Minimized
+                                Case "Maximized"
+                                    Main.WindowState1 = FormWindowState.Maximized
+                            End Select
+                        Case "WINDOW BOUNDS"
+                            ' Exactly four numbers: left, top, width, height. All four at -1 mean
+                            ' no saved bounds. Negative left and top become 0.
+                            MultipleValuesPR = params.Split(","c)
+                            If MultipleValuesPR.Length = 4 AndAlso IsNumericStr(MultipleValuesPR(0)) AndAlso IsNumericStr(MultipleValuesPR(1)) AndAlso
+                                    IsNumericStr(MultipleValuesPR(2)) AndAlso IsNumericStr(MultipleValuesPR(3)) AndAlso params <> "-1,-1,-1,-1" Then
+                                Me.Left = Math.Max(0, CInt(MultipleValuesPR(0)))
+                                Me.Top = Math.Max(0, CInt(MultipleValuesPR(1)))
+                                Me.Width = CInt(MultipleValuesPR(2))
+                                Me.Height = CInt(MultipleValuesPR(3))
+                            End If
+                        Case "GRAPHS WINDOW STATE"
+                            Select Case params
+                                Case "Normal"
+                                    Main.FrmGraphsWindowState = FormWindowState.Normal
+                                Case "Minimized"
+                                    Main.FrmGraphsWindowState = FormWindowState.Minimized
+                                Case "Maximized"
+                                    Main.FrmGraphsWindowState = FormWindowState.Maximized
+                            End Select
+                        Case "GRAPHS WINDOW BOUNDS"
+                            MultipleValuesPR = params.Split(","c)
+                            If MultipleValuesPR.Length = 4 AndAlso IsNumericStr(MultipleValuesPR(0)) AndAlso IsNumericStr(MultipleValuesPR(1)) AndAlso
+                                    IsNumericStr(MultipleValuesPR(2)) AndAlso IsNumericStr(MultipleValuesPR(3)) Then
+                                Main.FrmGraphsLocation = New Point(CInt(MultipleValuesPR(0)), CInt(MultipleValuesPR(1)))
+                                Main.FrmGraphsSize = New Size(CInt(MultipleValuesPR(2)), CInt(MultipleValuesPR(3)))
+                            End If
+                        Case "PERFORMANCE GRAPHS"
+                            Test_CheckBox2.Checked = (params = "True")
+                        Case "ALWAYS ON TOP"
+                            CheckBox9.Checked = (params = "True")
+                        Case "TAB INDEX"
+                            ' The saved value is a tab page Name. If no page matches, the selected
+                            ' tab stays as it is.
+                            For Each t As TabPage In TabControl1.TabPages
+                                If t.Name = params Then TabControl1.SelectedTab = t
+                            Next
+                        Case "TAB INDEX2"
+                            For Each t As TabPage In TabControl2.TabPages
+                                If t.Name = params Then TabControl2.SelectedTab = t
+                            Next
+                        Case "TAB INDEX3"
+                            For Each t As TabPage In TabControl3.TabPages
+                                If t.Name = params Then TabControl3.SelectedTab = t
+                            Next
+                        Case "TAB INDEX4"
+                            For Each t As TabPage In DmTabControl1.TabPages
+                                If t.Name = params Then DmTabControl1.SelectedTab = t
+                            Next
+                        Case "MILITARY TIME"
+                            CheckBox8.Checked = (params = "True")
+                        Case "DATE FORMAT"
+                            If params <> String.Empty Then ComboBox25.Text = params
+                        Case "MINIMIZE NOTIFICATION AREA"
+                            CheckBox10.Checked = (params = "True")
+                        Case "TEXT NOTIFICATION AREA"
+                            CheckBox2.Checked = (params = "True")
+                        Case "CLOSE PROMPT"
+                            CheckBox11.Checked = (params = "True")
+                        Case "DONT SHOW CLIENT CONNECTED MESSAGE"
+                            CheckBox24.Checked = (params = "True")
+                        Case "SCANNER DATA TO FILE"
+                            CheckBox6.Checked = (params = "True")
+                        Case "SHOW PASSWORDS"
+                            CheckBox32.Checked = (params = "True")
+                        Case "RSSI S-METER BARS"
+                            CheckBox36.Checked = (params = "True")
+                        Case "SYSTEM SITE NAMES"
+                            If params <> String.Empty Then ComboBox15.Text = params
+                        Case "START UP SOURCE CLIENT AUTO CONNECT"
+                            CheckBox13.Checked = (params = "True")
+                        Case "START UP WEB SERVER AUTO START"
+                            CheckBox5.Checked = (params = "True")
+                        Case "START UP WAIT FOR INTERNET CONNECTION"
+                            CheckBox35.Checked = (params = "True")
+                        Case "START UP DISPLAY CHECK"
+                            CheckBox20.Checked = (params = "True")
+                        Case "CHECK FOR NEWER VERSION"
+                            CheckBox14.Checked = (params = "True")
+                        Case "DARK MODE"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 2 Then Main.DarkModeMode = CInt(params)
+                        Case "ICON COLOR"
+                            ' Applied after the loop, once SelectedIcon is known, because a change
+                            ' of ComboBox21 rebuilds the icon at once.
+                            If params <> String.Empty Then IconColor = params
+                        Case "SHOW ACTIVITY ICON"
+                            CheckBox26.Checked = (params = "True")
+                        Case "DISPLAY ACTIVITY COLOR"
+                            If params <> String.Empty AndAlso params <> "Empty" Then ActivityColor = params
+                        Case "SELECTED ICON FILE NAME"
+                            If params <> String.Empty Then Main.SelectedIcon = params
+                        Case "CUSTOM CAPTION"
+                            If params <> String.Empty Then TextBox17.Text = params
+                        Case "SCANNER TYPE"
+                            If params <> String.Empty Then ComboBox11.Text = params
+                        Case "COMM PORT"
+                            If params <> String.Empty Then comPort = params
+                        Case "BAUD RATE"
+                            If IsNumericStr(params) Then ComboBox13.Text = params
+                        Case "URL DATA"
+                            If params <> String.Empty Then Main.URLDataList.Add(params)
+                        Case "URL AUDIO"
+                            If params <> String.Empty Then Main.URLAudioList.Add(params)
+                        Case "URL AUDIO GAIN"
+                            CheckBox102.Checked = (params = "True")
+                        Case "URL AUDIO LOG"
+                            Main.URLAudioLog = (params = "True")
+                        Case "URL AUDIO LOSS SHOW RESTART SCANNER"
+                            Main.URLAudioLossShowFrmRestartScanner = (params = "True")
+                        Case "PROTOCOL COMMAND"
+                            If params <> String.Empty Then Test_ComboBox1.Items.Add(params)
+                        Case "GET MY IP ADDRESS"
+                            If params <> String.Empty Then Main.GetMyIPAddress = params
+                        Case "INTERNET CHECK ADDRESS"
+                            If params <> String.Empty Then Main.InternetCheckAddress = params
+
+                        Case "SOURCE CLIENT DEVICE ID"
+                            If params <> String.Empty Then Main.WaveInIDSC = params
+                        Case "SOURCE CLIENT CHANNELS"
+                            If params <> String.Empty Then Main.ChannelsSC = params
+                        Case "SOURCE CLIENT SAMPLESPERSEC"
+                            If IsNumericStr(params) Then Main.SampleRateSC = CInt(params)
+                        Case "SOURCE CLIENT MP3 BITRATE"
+                            If IsNumericStr(params) Then Main.mp3BitRateSC = CInt(params)
+                        Case "SOURCE CLIENT LEFT LINE LEVEL"
+                            ' Line-in levels are accepted only from 0 to 30, the sliders' range.
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 31 Then Main.LeftLineInLevelSC = CInt(params)
+                        Case "SOURCE CLIENT RIGHT LINE LEVEL"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 31 Then Main.RightLineInLevelSC = CInt(params)
+                        Case "WEB SERVER DEVICE ID"
+                            If params <> String.Empty Then Main.WaveInIDWS = params
+                        Case "WEB SERVER CHANNELS"
+                            If params <> String.Empty Then Main.ChannelsWS = params
+                        Case "WEB SERVER SAMPLESPERSEC"
+                            If IsNumericStr(params) Then Main.SampleRateWS = CInt(params)
+                        Case "WEB SERVER MP3 BITRATE"
+                            If IsNumericStr(params) Then Main.mp3BitRateWS = CInt(params)
+                        Case "WEB SERVER LEFT LINE LEVEL"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 31 Then Main.LeftLineInLevelWS = CInt(params)
+                        Case "WEB SERVER RIGHT LINE LEVEL"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 31 Then Main.RightLineInLevelWS = CInt(params)
+
+                        Case "SOURCE CLIENT SERVER TYPE"
+                            If params <> String.Empty Then ComboBox1.Text = params
+                        Case "SOURCE CLIENT SERVER NAME"
+                            If params <> String.Empty Then TextBox1.Text = params
+                        Case "SOURCE CLIENT SERVER PORT"
+                            If params <> String.Empty Then TextBox2.Text = params
+                        Case "SOURCE CLIENT SERVER MOUNT"
+                            If params <> String.Empty Then TextBox3.Text = params
+                        Case "SOURCE CLIENT SERVER STREAM ID"
+                            If params <> String.Empty Then TextBox23.Text = params
+                        Case "SOURCE CLIENT SERVER PASSWORD"
+                            If params <> String.Empty Then TextBox4.Text = params
+                        Case "SOURCE CLIENT STREAM NAME"
+                            If params <> String.Empty Then TextBox5.Text = params
+                        Case "SOURCE CLIENT DESC"
+                            If params <> String.Empty Then TextBox6.Text = params
+                        Case "SOURCE CLIENT GENRE"
+                            If params <> String.Empty Then ComboBox2.Text = params
+                        Case "SOURCE CLIENT HOMEPAGE"
+                            If params <> String.Empty Then TextBox7.Text = params
+                        Case "SOURCE CLIENT AUTOSTART"
+                            CheckBox1.Checked = (params = "True")
+                        Case "SOURCE CLIENT METADATAINBAND"
+                            Main.MetadataInband = (params = "True")
+                        Case "SOURCE CLIENT FEEDID"
+                            If params <> String.Empty Then Label22.Text = params
+                        Case "SOURCE CLIENT PEAK LISTENERS"
+                            If IsNumericStr(params) Then Main.PeakListenersSC = CInt(params)
+
+                        Case "WEB SERVER SERVERPORT"
+                            If params <> String.Empty Then TextBox8.Text = params
+                        Case "WEB SERVER MAXCONN"
+                            If params <> String.Empty Then TextBox10.Text = params
+                        Case "WEB SERVER WEBPAGE TITLE"
+                            If params <> String.Empty Then TextBox9.Text = params
+                        Case "WEB SERVER STREAM DESCRIPTION"
+                            If params <> String.Empty Then TextBox11.Text = params
+                        Case "WEB SERVER HOMEPAGE"
+                            If params <> String.Empty Then TextBox12.Text = params
+                        Case "WEB SERVER COMMENTS"
+                            If params <> String.Empty Then TextBox13.Text = params
+                        Case "WEB SERVER STREAM NAME"
+                            If params <> String.Empty Then TextBox22.Text = params
+                        Case "WEB SERVER HTML HEAD TITLE"
+                            If params <> String.Empty Then TextBox25.Text = params
+                        Case "WEB SERVER SERVE FOLDER"
+                            If params <> String.Empty Then Label112.Text = params
+                        Case "WEB SERVER ALWAYS SERVE STREAM DESCRIPTION"
+                            CheckBox21.Checked = (params = "True")
+                        Case "WEB SERVER PASSWORD PROTECT AUDIO"
+                            If params <> String.Empty Then TextBox14.Text = params
+                        Case "WEB SERVER SERVERPASSWORD"
+                            If params <> String.Empty Then TextBox21.Text = params
+                        Case "WEB SERVER ADMINPASSWORD"
+                            If params <> String.Empty Then TextBox20.Text = params
+                        Case "WEB SERVER HTTPS"
+                            ' Values other than "1" or "2" leave the default radio button selected.
+                            Select Case params
+                                Case "1"
+                                    RadioButton21.Checked = True
+                                Case "2"
+                                    RadioButton22.Checked = True
+                            End Select
+                        Case "WEB SERVER REDIRECT HTTP TO HTTPS"
+                            CheckBox15.Checked = (params = "True")
+                        Case "WEB SERVER CERTIFICATE TYPE"
+                            Select Case params
+                                Case "1"
+                                    RadioButton23.Checked = True
+                                Case "2"
+                                    RadioButton24.Checked = True
+                                Case "3"
+                                    RadioButton25.Checked = True
+                            End Select
+                        Case "LETS ENCRYPT DOMAIN"
+                            If params <> String.Empty Then TextBox27.Text = params
+                        Case "LETS ENCRYPT AUTO RENEWAL"
+                            DmCheckBox1.Checked = (params = "True")
+                        Case "USER CERTIFICATE PUBLIC KEY FILE"
+                            If params <> String.Empty Then MyTextBox3DBorder4.Text = params
+                        Case "USER CERTIFICATE PRIVATE KEY FILE"
+                            If params <> String.Empty Then MyTextBox3DBorder5.Text = params
+                        Case "USER CERTIFICATE PRIVATE KEY PASSWORD"
+                            If params <> String.Empty Then TextBox123.Text = params
+                        Case "SELF-SIGNED DOMAIN"
+                            If params <> String.Empty Then TextBox50.Text = params
+                        Case "WEB SERVER PEAK LISTENERS"
+                            If IsNumericStr(params) Then Main.PeakListenersWS = CInt(params)
+
+                        Case "METADATA SOURCE"
+                            If IsNumericStr(params) Then Main.MetaDataSource = CInt(params)
+                        Case "METADATA PROGRAM LOCATION"
+                            If params <> String.Empty Then Main.MetaDataOtherProgramLocation = params
+                        Case "METADATA FILE NAME"
+                            If params <> String.Empty Then Main.MetaDataFile = params
+                        Case "METADATA FILE OPTION"
+                            If IsNumericStr(params) AndAlso CInt(params) < ComboBox16.Items.Count Then ComboBox16.SelectedIndex = CInt(params)
+                        Case "METADATA CUSTOM FORMAT"
+                            ' "BLANK" is how an empty custom format is stored. An empty value
+                            ' would keep the "%C" default instead.
+                            If params = "BLANK" Then
+                                Main.MetadataCustomFormat = String.Empty
+                            ElseIf params <> String.Empty Then
+                                Main.MetadataCustomFormat = params
+                            End If
+                        Case "METADATA SHOW SCANNING TAG"
+                            Main.MetaDataShowScanningTag = (params = "True")
+                        Case "METADATA SCANNING TAG"
+                            If params <> String.Empty Then Main.MetaDataScanningTag = params
+                        Case "METADATA REMOVE TEXT"
+                            If params <> String.Empty Then TextBox24.Text = params
+
+                        Case "LEFT SPEAKER OUT"
+                            ' Speaker output levels are accepted only from 0 to 60, the sliders'
+                            ' range.
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 61 Then Main.LeftSpeakerOut = CInt(params)
+                        Case "RIGHT SPEAKER OUT"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) < 61 Then Main.RightSpeakerOut = CInt(params)
+                        Case "AUDIO TEST SERVICE"
+                            If params <> String.Empty Then Main.AudioTestService = params
+                        Case "AUDIO TEST TONE TYPE"
+                            If params <> String.Empty Then Main.TestToneType = params
+                        Case "AUDIO TEST TONE LEVEL"
+                            ' -90 to 0 dB, the level slider's range.
+                            If IsNumericStr(params) AndAlso CInt(params) > -91 AndAlso CInt(params) < 1 Then Main.TestToneLevel = CInt(params)
+                        Case "AUDIO TEST TONE FREQUENCY"
+                            ' 50 to 4000 Hz, the frequency sliders' range.
+                            If IsNumericStr(params) AndAlso CInt(params) > 49 AndAlso CInt(params) < 4001 Then Main.TestToneFrequency = CInt(params)
+                        Case "AUDIO TEST AMPLIFY LEVEL"
+                            If IsNumericStr(params) AndAlso CInt(params) > -1 AndAlso CInt(params) <= TrackBar509.Maximum Then Main.TestAmplifyLevel = CInt(params)
+                        Case "AUDIO MONITOR SOURCE"
+                            Main.MonitorSource = (params = "True")
+                        Case "AUDIO MONITOR LONG LEVELS"
+                            Main.MonitorLongLevel = (params = "True")
+                        Case "AUDIO MONITOR HOT LEVELS"
+                            Main.MonitorHotlevel = (params = "True")
+                        Case "AUDIO MONITOR CLIPPING"
+                            Main.MonitorClipping = (params = "True")
+                        Case "AUDIO MONITOR TIME"
+                            If IsNumericStr(params) Then Main.MonitorTime = CInt(params)
+                        Case "AUDIO METER MODE"
+                            If IsNumericStr(params) Then Main.LevelMeters = CInt(params)
+                        Case "AUDIO INDICATOR TEXT MODE"
+                            If IsNumericStr(params) Then Main.LevelIndicators = CInt(params)
+                        Case "AUDIO LOOPBACK"
+                            Main.AudioLoopback = (params = "True")
+                        Case "AUDIO CAPTURE TONE"
+                            CheckBox17.Checked = (params = "True")
+                        Case "PLAYBACK LEVEL MOVE TOGETHER"
+                            CheckBox19.Checked = (params = "True")
+                        Case "AUDIO SCOPE MODE"
+                            If IsNumericStr(params) Then Main.ScopeMode = CInt(params)
+                        Case "AUDIO SCOPE COLOR"
+                            If params <> String.Empty AndAlso params <> "Empty" Then Main.AudioScopeColor = Color.FromName(params)
+                        Case "SCALE AMPLITUDE"
+                            CheckBox3.Checked = (params = "True")
+                        Case "AUDIO SCOPE SHOW RED PEAK"
+                            CheckBox4.Checked = (params = "True")
+                        Case "AUDIO SCOPE FREQUENCY MARKER"
+                            ' Form1_Resize sets the slider's range from the scope's width; Load runs
+                            ' it after this, so it runs here first for the saved position to fit.
+                            If IsNumericStr(params) Then
+                                Form1_Resize(Nothing, Nothing)
+                                TrackBar14.Value = CInt(params)
+                            End If
+                        Case "NOTCH FILTERS"
+                            ' This key may appear many times. Each line is appended in file order.
+                            Main.FiltersList.Add(params)
+                    End Select
+                End If
+            Next
+        End If
+
+        ' The colour lists are completed in Load after this, so a saved colour that is not in the
+        ' designed list is added now; Load then skips it as already present.
+        If ComboBox21.FindStringExact(IconColor) = -1 AndAlso Color.FromName(IconColor).IsKnownColor Then ComboBox21.Items.Add(IconColor)
+        ComboBox21.Text = IconColor
+        If ComboBox22.FindStringExact(ActivityColor) = -1 AndAlso Color.FromName(ActivityColor).IsKnownColor Then ComboBox22.Items.Add(ActivityColor)
+        ComboBox22.Text = ActivityColor
+
+        ' Controls are filled after the loop so they show either the loaded value or the default.
+        Label20.Text = CStr(Main.PeakListenersSC)
+        Label41.Text = CStr(Main.PeakListenersWS)
+
+        TextBox15.Text = Main.MetadataCustomFormat
+        CheckBox7.Checked = Main.MetaDataShowScanningTag
+        TextBox16.Text = Main.MetaDataScanningTag
+        ' The scanning tag box is editable only while the show-scanning-tag option is checked.
+        TextBox16.Enabled = CheckBox7.Checked
+        If Main.MetaDataFile <> String.Empty Then Label124.Text = "File:  " & Main.MetaDataFile.Trim
+        If Test_ComboBox1.Items.Count > 0 Then Test_ComboBox1.SelectedIndex = 0
+
+        ' These handlers run only on a change, so the globals they keep are set here as well, in
+        ' case a saved value equals the control's designed value.
+        Main.MilitaryTime = CheckBox8.Checked
+        Main.MonthDayYearFormat = ComboBox25.Text
+        Main.ShowPasswords = CheckBox32.Checked
+        Main.URLAudioGain = CheckBox102.Checked
+        Main.MetaDataFilter = TextBox24.Text
+        Main.MetaDataFileOption = ComboBox16.SelectedIndex
 
     End Sub
 

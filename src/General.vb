@@ -4,11 +4,14 @@ Imports System.IO
 Imports System.Net
 Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography.X509Certificates
+Imports Native
 
 ''' <summary>
 ''' Shared helpers for the app. Several members read fMain controls, ScannerData1 and other app-wide
 ''' state directly, so they only work once those exist.
 ''' </summary>
+Namespace Legacy
+
 Friend Module General
 
 #Region "Global Calls - No OOP"
@@ -491,6 +494,33 @@ Friend Module General
         Return bmpIcon
     End Function
 
+    ''' <summary>
+    ''' The program icon in the display colour: the band of CreateBitmapDisplayColors as an icon.
+    ''' </summary>
+    Function DrawDisplayColorsIcon(ByVal SolidColor As Boolean) As Icon
+        Using bmpIcon As Bitmap = CreateBitmapDisplayColors(SolidColor)
+            Return Icon.FromHandle(bmpIcon.GetHicon)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' State of the program for a bug report: version, system, scanner and both services'
+    ''' audio settings. Reads the form's controls, so it runs on the form's thread.
+    ''' </summary>
+    Function GenerateBugReport() As String
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("Version: " & VersionNumber & BuildRevisionNumber)
+        sb.AppendLine("OS: " & GetOSVersion())
+        sb.AppendLine("Hardware: " & HardwareSigniture)
+        sb.AppendLine("Started: " & TimeStartedProgram.ToString(MonthDayYearFormat & " " & GetTimeFormat()))
+        sb.AppendLine("Scanner: " & _RadioType.ToString & " Port: " & fMain.ComboBox12.Text)
+        sb.AppendLine("Source Client: " & WaveInIDSC & ", " & ChannelsSC & ", " & SampleRateSC & " Hz, " & mp3BitRateSC & " kbps")
+        sb.AppendLine("Web Server: " & WaveInIDWS & ", " & ChannelsWS & ", " & SampleRateWS & " Hz, " & mp3BitRateWS & " kbps")
+        sb.AppendLine("Metadata Source: " & MetaDataSource)
+        sb.AppendLine("Dark Mode: " & DarkModeMode)
+        Return sb.ToString
+    End Function
+
     Function DrawActivityIcon(ByVal Icon1 As Icon, ByVal FullBorder As Boolean) As Icon
         Dim IconBorder As New Bitmap(Icon1.ToBitmap())
 
@@ -595,3 +625,5 @@ Friend Module General
 #End Region
 
 End Module
+
+End Namespace

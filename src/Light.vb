@@ -83,7 +83,7 @@ Public Class Light
     'Define a set-only property named Illuminate that is a boolean.
     Public WriteOnly Property Illuminate() As Boolean
         Set(ByVal Value As Boolean)
-            ' Only Illuminate repaints at once. Changes to Round, OnLight and Offight show at the
+            ' Only Illuminate repaints at once. Changes to Round, OnLight and OffLight show at the
             ' next repaint.
             _Illuminate = Value
             Invalidate()                                                    'cause repaint of ctl
@@ -111,7 +111,7 @@ Public Class Light
     End Property
 
     'Define a property named OffLight that is a color
-    Public Property Offight() As System.Drawing.Color
+    Public Property OffLight() As System.Drawing.Color
         Get
             Return _OffLight
         End Get

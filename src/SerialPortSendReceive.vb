@@ -18,6 +18,15 @@ Module SerialPortSendReceive
     ''' reply is discarded.
     ''' </summary>
     Public Function SerialPortSendReceivePoll(ByVal SendData As String) As String
+        ' One exchange at a time: a raw command from SendToScannerOneTime waits for the poll.
+        SyncLock PollLock
+            Return SerialPortSendReceivePoll1(SendData)
+        End SyncLock
+    End Function
+
+    Private ReadOnly PollLock As New Object
+
+    Private Function SerialPortSendReceivePoll1(ByVal SendData As String) As String
         If ProgramFinishedLoading = False Then Return String.Empty
         If ProgramClosing = True Then Return String.Empty
         If SerialPort1 Is Nothing Then Return String.Empty
@@ -211,6 +220,42 @@ Module SerialPortSendReceive
         End Try
         Return Buffer
     End Function
+
+    ''' <summary>
+    ''' The raw-command tool of the Test &amp; Extras tab: sends Command as typed (the caller adds the
+    ''' CR), waits until the scanner has answered and gone quiet for 200 ms or 2000 ms have passed,
+    ''' and shows the answer in Test_TextBox3. Runs between polls, never inside one.
+    ''' </summary>
+    Public Sub SendToScannerOneTime(ByVal Command As String)
+        Dim Reply As String = String.Empty
+        If SerialPort1 Is Nothing OrElse SerialPort1.IsOpen = False Then
+            fMain.Test_TextBox3.Text = "Scanner Port Not Open"
+            Exit Sub
+        End If
+        SyncLock PollLock
+            Try
+                SerialPort1.ReadExisting()
+                SerialPort1.Write(Command)
+                Dim sw As Stopwatch = Stopwatch.StartNew
+                Dim Quiet As Stopwatch = Stopwatch.StartNew
+                Do While sw.ElapsedMilliseconds < 2000
+                    Thread.Sleep(20)
+                    Application.DoEvents()
+                    Dim s As String = SerialPort1.ReadExisting()
+                    If s <> String.Empty Then
+                        Reply &= s
+                        Quiet.Restart()
+                    ElseIf Reply <> String.Empty AndAlso Quiet.ElapsedMilliseconds >= 200 Then
+                        Exit Do
+                    End If
+                Loop
+            Catch ex As Exception
+                Reply = ex.Message
+            End Try
+        End SyncLock
+        If Reply = String.Empty Then Reply = "No Answer"
+        fMain.Test_TextBox3.Text = CleanASCII_2(Reply.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf))
+    End Sub
 
     Public Sub ClearComPort()
         If ProgramClosing = True Then Exit Sub

@@ -12,7 +12,7 @@ Imports System.Web
 
 Public Class SourceClient : Implements IDisposable
 
-    Private Const AUDIOLENGTH As Integer = 1000
+    Private AUDIOLENGTH As Integer
 
     Private _ServerType As String
     Private _Address As String
@@ -36,7 +36,7 @@ Public Class SourceClient : Implements IDisposable
     Public Sub New(ByVal ServerType As String, ByVal Address As String, ByVal Name As String, _
                    ByVal Desc As String, ByVal Genre As String, ByVal WebSite As String, ByVal Port As String, _
                    ByVal Pass As String, ByVal Mount As String, ByVal FeedID As String, ByVal MetaDataInBand As Boolean, _
-                   ByVal mp3BitRate As Integer, ByVal Channels As String, ByVal SampleRate As Integer)
+                   ByVal mp3BitRate As Integer, ByVal Channels As String, ByVal SampleRate As Integer, ByVal CombineBytes As Integer)
 
         _ServerType = ServerType
         _Address = Address
@@ -52,6 +52,8 @@ Public Class SourceClient : Implements IDisposable
         _mp3BitRate = mp3BitRate
         _Channels = Channels
         _SampleRate = SampleRate
+        'number of MP3 bytes combined into one block per send (also the in-band metadata interval)
+        AUDIOLENGTH = CombineBytes
 
         BytesTXSC = 0
         BytesRXSC = 0
@@ -69,6 +71,9 @@ Public Class SourceClient : Implements IDisposable
     Private Sub ConnectToServer()
 
         Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+
+        'the form's handler is attached once the constructor has returned
+        Thread.Sleep(100)
 
         Try
 
@@ -132,8 +137,7 @@ Public Class SourceClient : Implements IDisposable
 
 
                 'receive 
-                _TcpClient.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length)
-                BytesRXSC += CULng(ReceiveBuffer.Length)
+                BytesRXSC += CULng(_TcpClient.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length))
                 StringData = System.Text.Encoding.ASCII.GetString(ReceiveBuffer)
 
                 If StringData.Contains("Authentication Required") Then
@@ -177,8 +181,7 @@ Public Class SourceClient : Implements IDisposable
                 BytesTXSC += CULng(SendBuffer.Length)
 
                 'receive 
-                _TcpClient.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length)
-                BytesRXSC += CULng(ReceiveBuffer.Length)
+                BytesRXSC += CULng(_TcpClient.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length))
                 StringData = System.Text.Encoding.ASCII.GetString(ReceiveBuffer)
 
                 If StringData.ToLower.Contains("invalid password") Then
@@ -196,7 +199,7 @@ Public Class SourceClient : Implements IDisposable
                     tc.Connect(_Address, CInt(_Port))
                     'GET /admin.cgi?pass=PASSWORD&mode=updinfo&song=SONGTITLE HTTP/1.0 
                     StringData = "GET /admin.cgi?pass=" & _Pass & "&mode=updinfo&song=" & _
-                        HttpUtility.UrlEncode(MetaData1).Trim & " HTTP/1.0" & vbCrLf
+                        HttpUtility.UrlEncode(Main.MetaDataWebPageSC).Trim & " HTTP/1.0" & vbCrLf
                     StringData += "User-Agent: (Mozilla Compatible)" & vbCrLf
                     StringData += vbCrLf
 
@@ -204,11 +207,12 @@ Public Class SourceClient : Implements IDisposable
                     tc.GetStream.Write(SendBuffer, 0, SendBuffer.Length)
                     BytesTXSC += CULng(SendBuffer.Length)
 
-                    tc.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length)
-                    BytesRXSC += CULng(ReceiveBuffer.Length)
+                    BytesRXSC += CULng(tc.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length))
                     StringData = System.Text.Encoding.ASCII.GetString(ReceiveBuffer)
 
-                    If StringData.Contains("OK2") = False Then
+                    'Icecast's SHOUTcast-compatible port answers admin.cgi over HTTP instead of "OK2" (before any
+                    'audio with "400 - Source does not exist"); SendMetadataOutBand sends the title with the first audio
+                    If StringData.Contains("OK2") = False AndAlso StringData.StartsWith("HTTP/") = False Then
                         RaiseEvent UpdateGUI(51, New String() {"SC", "Source Client Unable To Connect To A " & _ServerType & " Server"})
                         RaiseEvent UpdateGUI(48, String.Empty)
                         Exit Sub
@@ -226,7 +230,7 @@ Public Class SourceClient : Implements IDisposable
         Catch ex As Exception
             If _TcpClient IsNot Nothing Then
                 RaiseEvent UpdateGUI(51, New String() {"SC", "Source Client Unable To Connect To A " & _ServerType & " Server"})
-                RaiseEvent UpdateGUI(48, String.Empty)
+                RaiseEvent UpdateGUI(48, "Reconnect")
             End If
             Exit Sub
         End Try
@@ -275,13 +279,14 @@ Public Class SourceClient : Implements IDisposable
                     Else
 
                         'in-band for broadcastify -new 10/19/2009
-                        If ArraysEqual(MetaDataDataAudioSCb, Main.MetaDataAudioSC) = True Then
-                            Main.MetaDataAudioSC = Encoding.ASCII.GetBytes(ChrW(CByte(0)))
+                        Dim MetaDataAudioSC As Byte() = Main.MetaDataBytesSC
+                        If ArraysEqual(MetaDataDataAudioSCb, MetaDataAudioSC) = True Then
+                            MetaDataAudioSC = Encoding.ASCII.GetBytes(ChrW(CByte(0)))
                         Else
-                            MetaDataDataAudioSCb = Main.MetaDataAudioSC
+                            MetaDataDataAudioSCb = MetaDataAudioSC
                         End If
 
-                        AudioBuffer = CombineBytes(AudioBuffer, Main.MetaDataAudioSC)
+                        AudioBuffer = CombineBytes(AudioBuffer, MetaDataAudioSC)
 
                         _TcpClient.GetStream.Write(AudioBuffer, 0, AudioBuffer.Length)
                         BytesTXSC += CULng(AudioBuffer.Length)
@@ -310,10 +315,13 @@ Public Class SourceClient : Implements IDisposable
             'report a timeout when the client is gone, or after 10 failed attempts
             If _ClientConnected = False OrElse _TcpClient.Connected = False OrElse ClientDisconectedCount > 9 Then
                 RaiseEvent UpdateGUI(51, New String() {"SC", "Source Client - " & _ServerType & " Timeout"})
-                RaiseEvent UpdateGUI(48, String.Empty)
+                RaiseEvent UpdateGUI(48, "Reconnect")
             End If
 
         End Try
+
+        'a chunk longer than a block leaves whole blocks waiting: send them too, so the output keeps up with the encoder
+        If AudioBuffer2.Length >= AUDIOLENGTH Then AudioMP3(New Byte(-1) {})
 
     End Sub
 
@@ -326,7 +334,7 @@ Public Class SourceClient : Implements IDisposable
 
 
         Try
-            MetaData = HttpUtility.UrlEncode(MetaData1).Trim
+            MetaData = HttpUtility.UrlEncode(Main.MetaDataWebPageSC).Trim
 
             If LastMetadata <> MetaData Then
 
@@ -413,8 +421,7 @@ Public Class SourceClient : Implements IDisposable
 
                 'receive
                 ReceiveBuffer = New Byte(tc.ReceiveBufferSize) {}
-                tc.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length)
-                BytesRXSC += CULng(ReceiveBuffer.Length)
+                BytesRXSC += CULng(tc.GetStream.Read(ReceiveBuffer, 0, ReceiveBuffer.Length))
                 s = System.Text.Encoding.ASCII.GetString(ReceiveBuffer)
 
 

@@ -59,4 +59,7 @@ Module Test
     Public Sub dr(ByVal Str1 As String)
 
     End Sub
+    Public Sub DebugPrint(ByVal Message As String)
+
+    End Sub
 End Module

@@ -71,6 +71,128 @@ Public Class WaveIn
     <DllImport("kernel32.dll", EntryPoint:="ResetEvent", CallingConvention:=CallingConvention.Winapi, CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Private Shared Sub ResetEvent(ByVal hWnd As IntPtr)
     End Sub
 
+    Private _QueueThread As System.Threading.Thread
+    Private _LastMeterCode As Integer
+    Private _LastMeterData As Integer()
+
+    ''' <summary>
+    ''' Type is 1 for the source client and 2 for the web server. Opens capture device DeviceID
+    ''' (-1 = the system's choice; -2 = URL audio, which has no device) as 16-bit stereo with Buffers
+    ''' buffers of BufferSize samples, creates the MP3 encoder for ChannelMode ("Stereo" or mono)
+    ''' at MP3BitRate kbit/s (resampled to ResampleRate when it is above 0), and starts the
+    ''' capture thread. A failure is returned in ErrorMessage; the caller then disposes the object.
+    ''' </summary>
+    Public Sub New(ByVal Type As Integer, ByVal DeviceID As Integer, ByVal ChannelMode As String, ByVal SamplesPerSec As Integer, ByVal MP3BitRate As Integer, ByVal ResampleRate As Integer, ByVal Buffers As Integer, ByVal BufferSize As Integer, ByRef ErrorMessage As String)
+        _Type = Type
+        _DeviceID = DeviceID
+        _ChannelMode = ChannelMode
+        _SamplesPerSec = SamplesPerSec
+        _MP3BitRate = MP3BitRate
+        _MP3Resample = ResampleRate > 0
+        _Buffers = Buffers
+        ' The blocks are handled as interleaved left/right pairs, so an odd size (11025 Hz * 0.2 =
+        ' 2205) is cut to whole pairs.
+        _BufferSize = BufferSize - (BufferSize Mod 2)
+        ReDim _BufferStereo(_BufferSize - 1)
+        ReDim _BufferMono(CInt(_BufferSize / 2) - 1)
+        ErrorMessage = String.Empty
+
+        Try
+            _ConvertPCMToMP3 = New ConvertPCMToMP3(If(_ChannelMode = "Stereo", 2, 1), _SamplesPerSec, _MP3BitRate, ResampleRate)
+            AddHandler _ConvertPCMToMP3.MP3Data, AddressOf ConvertPCMToMP3_MP3Data
+        Catch ex As Exception
+            ErrorMessage = "MP3 Encoder: " & ex.Message
+            Return
+        End Try
+
+        If _DeviceID = -2 Then
+            Return
+        End If
+
+        Try
+            With _WaveFormat
+                .wFormatTag = CShort(Wave.WAVE_FORMAT_PCM)
+                .nChannels = 2
+                .nSamplesPerSec = _SamplesPerSec
+                .wBitsPerSample = 16
+                .nBlockAlign = CShort(.nChannels * .wBitsPerSample / 8)
+                .nAvgBytesPerSec = .nSamplesPerSec * .nBlockAlign
+            End With
+            ' Auto-reset event the device sets after each filled buffer. The name is "" because
+            ' Mono's VBByRefStr marshalling fails on Nothing.
+            _lEventHandle = CreateEvent(IntPtr.Zero, False, False, "")
+            _Result = waveInOpen(_WavePtr, _DeviceID, _WaveFormat, _lEventHandle, 0, Wave.CALLBACK_EVENT)
+            If _Result <> 0 Then
+                ErrorMessage = "waveInOpen Error " & _Result
+                Return
+            End If
+
+            ' The device writes dwFlags and dwBytesRecorded into the headers after waveInAddBuffer
+            ' returns, so the array is pinned before any header is handed over.
+            ReDim _WaveHeader(_Buffers - 1)
+            _HeaderHandle = GCHandle.Alloc(_WaveHeader, GCHandleType.Pinned)
+            For _CountBuffer = 0 To _Buffers - 1
+                With _WaveHeader(_CountBuffer)
+                    .lpData = Marshal.AllocHGlobal(_BufferSize * 2)
+                    .dwBufferLength = _BufferSize * 2
+                    .dwUser = New IntPtr(_CountBuffer)
+                End With
+                _Result = waveInPrepareHeader(_WavePtr, _WaveHeader(_CountBuffer), Marshal.SizeOf(_WaveHeader(_CountBuffer)))
+                If _Result = 0 Then
+                    _Result = waveInAddBuffer(_WavePtr, _WaveHeader(_CountBuffer), Marshal.SizeOf(_WaveHeader(_CountBuffer)))
+                End If
+                If _Result <> 0 Then
+                    ErrorMessage = "waveInPrepareHeader/AddBuffer Error " & _Result
+                    Return
+                End If
+            Next
+
+            _Running = True
+            _Result = waveInStart(_WavePtr)
+            If _Result <> 0 Then
+                _Running = False
+                ErrorMessage = "waveInStart Error " & _Result
+                Return
+            End If
+            _QueueThread = New System.Threading.Thread(AddressOf WaveInQueueProc)
+            _QueueThread.IsBackground = True
+            _QueueThread.Name = "WaveIn " & _Type
+            _QueueThread.Start()
+
+        Catch ex As Exception
+            _Running = False
+            ErrorMessage = ex.Message
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sends the last meter levels again, for a tab that has just been shown (UpdateGUI1 only
+    ''' updates the visible tab).
+    ''' </summary>
+    Public Sub ForceUpdateGUI()
+        If _LastMeterData IsNot Nothing Then
+            RaiseEvent UpdateGUI(_LastMeterCode, _LastMeterData)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Hands the encoder's MP3 frames to the service this capture feeds.
+    ''' </summary>
+    Private Sub ConvertPCMToMP3_MP3Data(ByVal Data As Byte())
+        Select Case _Type
+            Case 1  'Source Client
+                Dim SourceClient As SourceClient = fMain.SourceClient1
+                If SourceClient IsNot Nothing Then
+                    SourceClient.AudioMP3(Data)
+                End If
+            Case 2  'WebServer
+                Dim WebServer As WebServer = fMain.WebServer1
+                If WebServer IsNot Nothing Then
+                    WebServer.AudioMP3(Data)
+                End If
+        End Select
+    End Sub
+
     ''' <summary>
     ''' Capture thread body: waits for the device event, then processes and requeues every buffer in
     ''' index order.
@@ -182,9 +304,9 @@ Public Class WaveIn
         If AudioLoopback = True AndAlso ((AudioTestService = "Source Client" AndAlso _Type = 1) OrElse (AudioTestService = "Web Server" AndAlso _Type = 2)) Then
             Select Case _ChannelMode
                 Case "Stereo"
-                    fMain.PlaybackProcessing(1, _BufferStereo, _ChannelMode, _SamplesPerSec)
+                    fMain.PlaybackProcessing(1, _BufferStereo, _ChannelMode, _SamplesPerSec, _MP3BitRate)
                 Case Else
-                    fMain.PlaybackProcessing(1, _BufferMono, _ChannelMode, _SamplesPerSec)
+                    fMain.PlaybackProcessing(1, _BufferMono, _ChannelMode, _SamplesPerSec, _MP3BitRate)
             End Select
         End If
 
@@ -196,7 +318,7 @@ Public Class WaveIn
                 If fMain.SourceClient1 IsNot Nothing Then
                     Select Case _ChannelMode
                         Case "Stereo"
-                            If BroadcastLockout Then
+                            If BroadcastLockoutFlagSC Then
                                 ' Lockout is applied only after ProcessAudio has measured the
                                 ' block. Meters and analyzer alerts keep tracking the live input
                                 ' while the encoder receives zeros.
@@ -208,7 +330,7 @@ Public Class WaveIn
                                 _ConvertPCMToMP3.mp3Encode(_BufferStereo)
                             End If
                         Case Else
-                            If BroadcastLockout Then
+                            If BroadcastLockoutFlagSC Then
                                 For i As Integer = 0 To _BufferMono.Length - 1    'Send silence instead of sound, but keep the MP3 stream open.
                                     _BufferMono(i) = 0
                                 Next
@@ -223,7 +345,7 @@ Public Class WaveIn
                 If fMain.WebServer1 IsNot Nothing Then
                     Select Case _ChannelMode
                         Case "Stereo"
-                            If BroadcastLockout Then
+                            If BroadcastLockoutFlagWS Then
                                 For i As Integer = 0 To _BufferStereo.Length - 1    'Send silence instead of sound, but keep the MP3 stream open.
                                     _BufferStereo(i) = 0
                                 Next
@@ -232,7 +354,7 @@ Public Class WaveIn
                                 _ConvertPCMToMP3.mp3Encode(_BufferStereo)
                             End If
                         Case Else
-                            If BroadcastLockout Then
+                            If BroadcastLockoutFlagWS Then
                                 For i As Integer = 0 To _BufferMono.Length - 1    'Send silence instead of sound, but keep the MP3 stream open.
                                     _BufferMono(i) = 0
                                 Next
@@ -729,12 +851,16 @@ Public Class WaveIn
         ' or during audio tests.
         If CDbl(myStopWatch1.Peek) > 50 Then
             If LastLeftMeterLevel <> LeftMeterLevel OrElse LastRightMeterLevel <> RightMeterLevel OrElse (CaptureTestToneOn AndAlso AudioTestService = "Source Client" AndAlso _Type = 1) OrElse (AudioTestService = "Web Server" AndAlso _Type = 2) Then
+                ' Payload: service, the two meter bar values (dB + 90, the form's meter scale:
+                ' it shows a meter value less 90 as dB), then the two indicator levels in dB.
                 Select Case _Type
                     Case 1  'Source Client
-                        RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterSC, New Integer() {LeftMeterLevel, RightMeterLevel, LeftIndicatorLevel, RightIndicatorLevel})
+                        _LastMeterCode = UpdateGUICodes.AudioMeterSC
                     Case 2  'Web Server
-                        RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterWS, New Integer() {LeftMeterLevel, RightMeterLevel, LeftIndicatorLevel, RightIndicatorLevel})
+                        _LastMeterCode = UpdateGUICodes.AudioMeterWS
                 End Select
+                _LastMeterData = New Integer() {_Type, LeftMeterLevel + 90, RightMeterLevel + 90, LeftIndicatorLevel, RightIndicatorLevel}
+                RaiseEvent UpdateGUI(_LastMeterCode, _LastMeterData)
             End If
             ' These are updated even when no event was raised, so the next change is measured
             ' against the last checked level.
@@ -747,7 +873,9 @@ Public Class WaveIn
             Case 1    'Virtual Oscilloscope
                 Select Case _Type
                     Case 1  'Source Client
-                        RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum1, New Object() {_SamplesPerSec, LeftChannelDB, RightChannelDB})
+                        RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum1, New Object() {1, _SamplesPerSec, LeftChannelDB, RightChannelDB})
+                    Case 2  'Web Server
+                        RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum2, New Object() {2, _SamplesPerSec, LeftChannelDB, RightChannelDB})
                 End Select
             Case 2, 3, 4    '2 = Virtual Spectrum Analyzer, 3 = Virtual Sonogram
                 ' Blocks of 80 samples are gathered in a per-instance cache until 320 are held.
@@ -800,9 +928,9 @@ Public Class WaveIn
                     RightChannelDB = FFT1.ProcessFFT(RightChannelDB)
                     Select Case _Type
                         Case 1  'Source Client
-                            RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum1, New Object() {_SamplesPerSec, LeftChannelDB, RightChannelDB})
+                            RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum1, New Object() {1, _SamplesPerSec, LeftChannelDB, RightChannelDB})
                         Case 2  'Web Server
-                            RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum2, New Object() {_SamplesPerSec, LeftChannelDB, RightChannelDB})
+                            RaiseEvent UpdateGUI(UpdateGUICodes.Spectrum2, New Object() {2, _SamplesPerSec, LeftChannelDB, RightChannelDB})
                     End Select
                 End If
         End Select
@@ -829,8 +957,8 @@ Public Class WaveIn
     End Function
 
     ''' <summary>
-    ''' Data depends on Code: a String() of prefix and message, an Integer() of meter values, or an
-    ''' Object() holding the sample rate and two Double arrays.
+    ''' Data depends on Code: a String() of prefix and message, an Integer() of service and meter
+    ''' values, or an Object() holding the service, the sample rate and two Double arrays.
     ''' </summary>
     Public Event UpdateGUI(ByVal Code As Integer, ByVal Data As Object)
 
@@ -887,9 +1015,9 @@ Public Class WaveIn
                 Case 1  'Source Client
                     ' The meters drop to the -96 floor with indicators at 0, so the display does
                     ' not keep the last level.
-                    RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterSC, New Integer() {-96, -96, 0, 0})
+                    RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterSC, New Integer() {1, -96, -96, 0, 0})
                 Case 2  'Web Server
-                    RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterWS, New Integer() {-96, -96, 0, 0})
+                    RaiseEvent UpdateGUI(UpdateGUICodes.AudioMeterWS, New Integer() {2, -96, -96, 0, 0})
             End Select
             RaiseEvent UpdateGUI(UpdateGUICodes.WaveInStop, Nothing)
         End If
@@ -904,4 +1032,66 @@ Public Class WaveIn
         GC.SuppressFinalize(Me)
     End Sub
 #End Region
+End Class
+
+''' <summary>
+''' Shared winmm constants and structures. Field order and sizes must stay as declared, because the
+''' structures are passed to winmm by position.
+''' </summary>
+Public Class Wave
+    Public Declare Function waveInGetNumDevs Lib "winmm.dll" () As Integer
+    Public Declare Function waveInGetDevCaps Lib "winmm.dll" Alias "waveInGetDevCapsA" (ByVal uDeviceID As Integer, ByRef lpCaps As WAVEINCAPS, ByVal uSize As Integer) As Integer
+    Public Const MMSYSERR_NOERROR As Integer = 0
+    Public Const WAVE_MAPPER As Integer = -1
+    Public Const WAVE_FORMAT_PCM As Integer = &H1
+    Public Const WHDR_DONE As Integer = &H1
+    Public Const WOM_DONE As Integer = &H3BD
+    Public Const CALLBACK_NULL As Integer = &H0
+    Public Const CALLBACK_WINDOW As Integer = &H10000
+    Public Const CALLBACK_THREAD As Integer = &H20000
+    Public Const CALLBACK_FUNCTION As Integer = &H30000
+    Public Const CALLBACK_EVENT As Integer = &H50000
+    Public Structure WAVEFORMATEX
+        Public wFormatTag As Short
+        Public nChannels As Short
+        Public nSamplesPerSec As Integer
+        Public nAvgBytesPerSec As Integer
+        Public nBlockAlign As Short
+        Public wBitsPerSample As Short
+    End Structure
+
+    Public Structure WAVEHDR
+        Public lpData As IntPtr
+        Public dwBufferLength As Integer
+        Public dwBytesRecorded As Integer
+        Public dwUser As IntPtr
+        Public dwFlags As Integer
+        Public dwLoops As Integer
+        Public lpNext As IntPtr
+        Public reserved As Integer
+    End Structure
+
+    <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential)> Public Structure WAVEINCAPS
+        Dim wMid As Short
+        Dim wPid As Short
+        Dim vDriverVersion As Integer
+        ''' <summary>
+        ''' The name field is a fixed 32 characters inline in the structure, so changing SizeConst
+        ''' shifts every field after it.
+        ''' </summary>
+        <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=32)> Public szPname As String
+        Dim dwFormats As Integer
+        Dim wChannels As Short
+        Dim wReserved As Short
+    End Structure
+
+    <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential)> Public Structure WAVEOUTCAPS
+        Dim wMid As Short
+        Dim wPid As Short
+        Dim vDriverVersion As Integer
+        <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=32)> Public szPname As String
+        Dim dwFormats As Integer
+        Dim wChannels As Short
+        Dim dwSupport As Integer
+    End Structure
 End Class

@@ -20,9 +20,19 @@ Public Class WebServerBasic : Implements IDisposable
     Private _ServerPort As Integer
     Private _Title As String
     Private _HtmlHeadTitle As String
+    Private _ShowMessage As Boolean
+
+    ''' <summary>
+    ''' True once the listener has bound its port; False again after Dispose.
+    ''' </summary>
+    Public ReadOnly Property IsServerRunning As Boolean
+        Get
+            Return _ServerRunning
+        End Get
+    End Property
 
     'Below are the error event handlers
-    Public Event InternalError(ByVal Message As String)
+    Public Event InternalError(ByVal Message As String, ByVal ShowMessage As Boolean)
 
     ''' <summary>
     ''' Listening starts on a pool thread, so the constructor returns before the port is bound. A
@@ -30,11 +40,12 @@ Public Class WebServerBasic : Implements IDisposable
     ''' moment misses it.
     ''' </summary>
     Public Sub New(ByVal ServerPort As Integer, ByVal Title As String,
-                   ByVal HtmlHeadTitle As String)
+                   ByVal ShowMessage As Boolean)
 
         _ServerPort = ServerPort
         _Title = Title
-        _HtmlHeadTitle = HtmlHeadTitle
+        _HtmlHeadTitle = Title
+        _ShowMessage = ShowMessage
 
         'Start listening for clients in a different thread
         ThreadPool.QueueUserWorkItem(
@@ -92,7 +103,7 @@ Public Class WebServerBasic : Implements IDisposable
                     Case 10048
                         RaiseEvent InternalError(
                              "Port " & _ServerPort & " in use" & vbCr & vbCr &
-                             "Check if another application is using the port")
+                             "Check if another application is using the port", _ShowMessage)
                 End Select
             End If
         Catch ex As Exception

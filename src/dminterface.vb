@@ -1,3 +1,4 @@
+Imports DarkMode
 ''' <summary>
 ''' A grid that stores its starting colours and styles, switches to dark styling when the mode
 ''' changes, and draws its own button cells, scroll-bar corner and border.

@@ -1,0 +1,217 @@
+Option Compare Text
+
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
+Imports System.Threading
+Imports Xunit
+
+''' <summary>
+''' The certificate jobs of the "Secure (HTTPS)" tab: a Let's Encrypt certificate from Debian's
+''' pebble ACME test server, which the Let's Encrypt test starts on loopback itself, a
+''' user-supplied PEM certificate with an encrypted key, and the auto-renewal check. Needs pebble,
+''' openssl, port 80 and MONO_IOMAP=all (the challenge folder is a backslash path).
+''' </summary>
+Public Class CertificatesTests
+    Implements IDisposable
+
+    Private Const Domain As String = "radio.example.com"
+    Private Shared ReadOnly WorkPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "certificates") & "/"
+
+    ''' <summary>
+    ''' The Certes stand-in takes its ACME directory from CERTES_ACME_DIRECTORY when first used, so
+    ''' it is pointed at pebble before anything touches Certificates; CERTES_ACME_CA is the CA of
+    ''' pebble's own TLS certificate, written by PebbleServer.
+    ''' </summary>
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("CERTES_ACME_DIRECTORY", "https://localhost:14000/dir")
+        Environment.SetEnvironmentVariable("CERTES_ACME_CA", WorkPath & "ca.pem")
+        If Main.ProgramDataFilesPath = String.Empty Then Main.ProgramDataFilesPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
+        Directory.CreateDirectory(WorkPath)
+    End Sub
+
+    Private ReadOnly PfxFile As String = Main.ProgramDataFilesPath & "letsencrypt.pfx"
+    Private ReadOnly LogFile As String = Main.ProgramDataFilesPath & "Web Server Certificates Log.txt"
+
+    ''' <summary>
+    ''' Certificates works on Main.fMain, so each test gets a main form made on its own thread.
+    ''' </summary>
+    Public Sub New()
+        Main.fMain = New FrmMain
+        Main.fMain.TextBox27.Text = Domain
+        File.Delete(LogFile)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.fMain.Dispose()
+    End Sub
+
+    Friend Shared Sub OpenSsl(Arguments As String)
+        Using P As Process = Process.Start(New ProcessStartInfo("openssl", Arguments) With {.UseShellExecute = False, .RedirectStandardError = True})
+            P.StandardError.ReadToEnd()
+            P.WaitForExit()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewLetsEncryptCertificateIsSavedAndShown()
+        Assert.True(Certes.Acme.WellKnownServers.LetsEncryptV2.IsLoopback)
+        File.Delete(PfxFile)
+        File.Delete(Main.ProgramDataFilesPath & "letsencrypt.key")
+        Main.fMain.RadioButton24.Checked = False
+        Main.fMain.RadioButton25.Checked = False
+        Main.fMain.RadioButton23.Checked = True
+
+        Using New PebbleServer(WorkPath)
+            ' As in the program, the request's continuations run on this (UI) thread while it pumps
+            ' messages; the closing message box is dismissed by the timer.
+            Dim Previous As SynchronizationContext = SynchronizationContext.Current
+            SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Dim Closer As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler Closer.Tick, Sub() Application.OpenForms.OfType(Of MyMessageBoxForm)().ToList().ForEach(Sub(Box) Box.Close())
+            Closer.Start()
+            Try
+                Certificates.NewOrRenewLetsEncryptCertificate()
+                Dim Limit As Date = Now.AddSeconds(90)
+                Do Until Now > Limit OrElse (File.Exists(LogFile) AndAlso {"Acquir", "fail", "Canceled"}.Any(Function(Word) File.ReadAllText(LogFile).Contains(Word)))
+                    Application.DoEvents()
+                    Thread.Sleep(20)
+                Loop
+            Finally
+                Closer.Dispose()
+                SynchronizationContext.SetSynchronizationContext(Previous)
+            End Try
+
+            Assert.EndsWith("Successfully Acquired Certificate", File.ReadAllLines(LogFile).Last())
+            Assert.True(File.Exists(PfxFile))
+
+            Assert.True(Certificates.GetCertDetails())
+            Assert.Equal(Domain, Main.fMain.Label157.Text)
+            Assert.StartsWith("CN=Pebble Intermediate CA", Main.fMain.Label158.Text)
+            Using Cert As New X509Certificate2(PfxFile, String.Empty)
+                Assert.Equal(Cert.NotBefore.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Main.fMain.Label159.Text)
+                Assert.Equal(Cert.NotAfter.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Main.fMain.Label160.Text)
+                Assert.Equal(Math.Round(Cert.NotAfter.Subtract(Now).TotalDays) & " days", Main.fMain.Label149.Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UserPemCertificateNeedsItsKeyPassword()
+        OpenSsl("req -x509 -newkey rsa:2048 -subj /CN=user.example -days 30 -passout pass:secret -keyout """ & WorkPath & "user.key"" -out """ & WorkPath & "user.crt""")
+        Main.fMain.RadioButton23.Checked = False
+        Main.fMain.RadioButton25.Checked = False
+        Main.fMain.RadioButton24.Checked = True
+        Main.fMain.MyTextBox3DBorder4.Text = WorkPath & "user.crt"
+        Main.fMain.MyTextBox3DBorder5.Text = WorkPath & "user.key"
+
+        Main.fMain.TextBox123.Text = "secret"
+        Certificates.GetCertDetails()
+        Assert.Equal("user.example", Main.fMain.Label157.Text)
+
+        Main.fMain.TextBox123.Text = "wrong"
+        Dim ex As Exception = Assert.Throws(Of Exception)(Function() Certificates.GetCertificate())
+        Assert.Equal("Check private key password and private key file valid ", ex.Message)
+    End Sub
+
+    <Fact>
+    Public Sub AutoRenewalSkipsACertificateWithMoreThanFiveDaysLeft()
+        OpenSsl("req -x509 -newkey rsa:2048 -nodes -subj /CN=" & Domain & " -days 30 -keyout """ & WorkPath & "le.key"" -out """ & WorkPath & "le.crt""")
+        OpenSsl("pkcs12 -export -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -inkey """ & WorkPath & "le.key"" -in """ & WorkPath & "le.crt"" -out """ & PfxFile & """")
+        Dim Written As Byte() = File.ReadAllBytes(PfxFile)
+
+        Certificates.AutoRenewal(False)
+
+        Assert.EndsWith("Auto Renewal Let's Encrypt Certificate '" & Domain & "' not ready to be renewed. Expires in 30 days", File.ReadAllLines(LogFile).Last())
+        Assert.Equal(Written, File.ReadAllBytes(PfxFile))
+    End Sub
+
+End Class
+
+''' <summary>
+''' Debian's pebble ACME server on 127.0.0.1:14000 (management 15000) with its mock DNS
+''' (pebble-challtestsrv, 127.0.0.1:8053) answering 127.0.0.1 for every name, so HTTP-01 checks
+''' reach port 80 here. Its TLS certificate comes from a CA made here (ca.pem); pebble's issuing
+''' root and intermediate go into the user's Root and CA stores while it runs, so issued chains build.
+''' </summary>
+Public Class PebbleServer
+    Implements IDisposable
+
+    Private ReadOnly Servers As New List(Of Process)
+    Private ReadOnly Trusted As New List(Of Tuple(Of StoreName, X509Certificate2))
+
+    Public Sub New(WorkPath As String)
+        Try
+            StartServers(WorkPath)
+        Catch
+            Dispose()
+            Throw
+        End Try
+    End Sub
+
+    Private Sub StartServers(WorkPath As String)
+        Dim Run As Action(Of String) = AddressOf CertificatesTests.OpenSsl
+        Run("req -x509 -newkey rsa:2048 -nodes -subj ""/CN=pebble test CA"" -days 30 -keyout """ & WorkPath & "ca.key"" -out """ & WorkPath & "ca.pem""")
+        Run("req -newkey rsa:2048 -nodes -subj /CN=localhost -keyout """ & WorkPath & "key.pem"" -out """ & WorkPath & "cert.csr""")
+        File.WriteAllText(WorkPath & "ext.cnf", "subjectAltName=DNS:localhost,IP:127.0.0.1" & vbLf)
+        Run("x509 -req -days 30 -CAcreateserial -in """ & WorkPath & "cert.csr"" -CA """ & WorkPath & "ca.pem"" -CAkey """ & WorkPath & "ca.key"" -extfile """ & WorkPath & "ext.cnf"" -out """ & WorkPath & "cert.pem""")
+        File.WriteAllText(WorkPath & "pebble-config.json",
+            "{""pebble"": {""listenAddress"": ""127.0.0.1:14000"", ""managementListenAddress"": ""127.0.0.1:15000"", " &
+            """certificate"": """ & WorkPath & "cert.pem"", ""privateKey"": """ & WorkPath & "key.pem"", " &
+            """httpPort"": 80, ""tlsPort"": 5001, ""ocspResponderURL"": """", ""externalAccountBindingRequired"": false}}")
+
+        Start("pebble-challtestsrv", "-defaultIPv4 127.0.0.1 -defaultIPv6 """" -dns01 127.0.0.1:8053 -http01 """" -https01 """" -tlsalpn01 """" -management 127.0.0.1:8055")
+        Start("pebble", "-config """ & WorkPath & "pebble-config.json"" -dnsserver 127.0.0.1:8053")
+
+        Trust(StoreName.Root, Fetch("https://127.0.0.1:15000/roots/0"))
+        Trust(StoreName.CertificateAuthority, Fetch("https://127.0.0.1:15000/intermediates/0"))
+    End Sub
+
+    Private Sub Start(FileName As String, Arguments As String)
+        Dim Info As New ProcessStartInfo(FileName, Arguments) With {.UseShellExecute = False}
+        Info.EnvironmentVariables("PEBBLE_VA_NOSLEEP") = "1"
+        Servers.Add(Process.Start(Info))
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the management port, then reads one PEM certificate from it.
+    ''' </summary>
+    Private Shared Function Fetch(Url As String) As X509Certificate2
+        Dim Limit As Date = Now.AddSeconds(20)
+        Do
+            Try
+                Dim Request As HttpWebRequest = CType(WebRequest.Create(Url), HttpWebRequest)
+                Request.ServerCertificateValidationCallback = Function() True
+                Using Response As WebResponse = Request.GetResponse(), Reader As New StreamReader(Response.GetResponseStream())
+                    Return New X509Certificate2(Text.Encoding.ASCII.GetBytes(Reader.ReadToEnd()))
+                End Using
+            Catch ex As WebException When Now < Limit
+                Thread.Sleep(200)
+            End Try
+        Loop
+    End Function
+
+    Private Sub Trust(Name As StoreName, Cert As X509Certificate2)
+        Dim Store As New X509Store(Name, StoreLocation.CurrentUser)
+        Store.Open(OpenFlags.ReadWrite)
+        Store.Add(Cert)
+        Store.Close()
+        Trusted.Add(Tuple.Create(Name, Cert))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each Item In Trusted
+            Dim Store As New X509Store(Item.Item1, StoreLocation.CurrentUser)
+            Store.Open(OpenFlags.ReadWrite)
+            Store.Remove(Item.Item2)
+            Store.Close()
+        Next
+        For Each Server As Process In Servers
+            If Not Server.HasExited Then Server.Kill()
+            Server.WaitForExit()
+            Server.Dispose()
+        Next
+    End Sub
+
+End Class

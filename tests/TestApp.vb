@@ -1,0 +1,72 @@
+Imports System.Threading
+
+' The tests share the program's globals (module Main), so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's main form for the tests the way the program does: the files its start-up
+''' check asks for lie in the program folder (under the test host that is the host's folder), the
+''' data folder is a fresh one through the program's own VirtualStore rule, and the form is
+''' created and shown, which runs its Load.
+''' </summary>
+Public Module TestApp
+
+    ''' <summary>Folder of the program and its stand-ins: the test output folder.</summary>
+    Public ReadOnly Property BinFolder As String
+        Get
+            Return AppDomain.CurrentDomain.BaseDirectory
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Makes a fresh data folder where the program's VirtualStore rule finds it and returns the
+    ''' root to hand to StartProgram.
+    ''' </summary>
+    Public Function NewDataRoot() As String
+        Dim Root As String = Path.Combine(Path.GetTempPath(), "apptest-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(Root, "VirtualStore", Application.StartupPath.Substring(3)))
+        Return Root
+    End Function
+
+    ''' <summary>Places the files the start-up check looks for in the program folder.</summary>
+    Public Sub PlaceProgramFiles()
+        For Each Name As String In {"ProScan1.dll", "lame_enc.dll"}
+            Dim Target As String = Path.Combine(Application.StartupPath, Name)
+            If Not File.Exists(Target) Then File.Copy(Path.Combine(BinFolder, Name), Target)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Creates and shows FrmMain with a fresh data folder (or the one under DataRoot, to read its
+    ''' saved settings) and returns it with its Load done.
+    ''' </summary>
+    Public Function StartProgram(Optional ByVal DataRoot As String = Nothing) As FrmMain
+        PlaceProgramFiles()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", If(DataRoot, NewDataRoot()))
+        Main.ProgramClosing = False
+        Main.ProgramFinishedLoading = False
+        Dim Form As New FrmMain
+        Form.Show()
+        Application.DoEvents()
+        Return Form
+    End Function
+
+    ''' <summary>Closes the form as the user does and lets its closing events run.</summary>
+    Public Sub StopProgram(ByVal Form As FrmMain)
+        Form.Close()
+        Application.DoEvents()
+        Form.Dispose()
+    End Sub
+
+    ''' <summary>Lets the form's events run until Condition holds or Seconds pass.</summary>
+    Public Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Double = 10) As Boolean
+        Dim Until As Date = Now.AddSeconds(Seconds)
+        Do Until Condition()
+            If Now > Until Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+End Module
