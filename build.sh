@@ -14,3 +14,6 @@ gcc -shared -fPIC -O2 -o "$OUT/libwinmm.so" stubs/winmm/winmm_stub.c -lpthread -
 cp "$OUT/libwinmm.so" "$OUT/libkernel32.so"
 # user32 stand-in: only DestroyIcon, which the program calls outside a Try.
 gcc -shared -fPIC -O2 -o "$OUT/libuser32.so" stubs/winmm/user32_stub.c -ldl
+# Scanner stand-in (ScannerSim.exe, see README) and the pty modem-line stand-in preloaded for serial runs.
+dotnet build stubs/ScannerSim/ScannerSim.vbproj -c Release -o "$OUT" -nologo -v q
+gcc -shared -fPIC -O2 -o "$OUT/libptyfix.so" stubs/ptyfix/ptyfix.c -ldl

@@ -518,6 +518,9 @@ Public Class DMComboBox
             MyBase.WndProc(m)
             Exit Sub
         End If
+        ' Without the user32 and gdi32 paint calls (Mono has neither), the first call throws and
+        ' the message goes to the native control as in light mode.
+        Try
         Select Case m.Msg
             ' For this message wParam is a device context. Its background is set to BackColor and
             ' a brush of that colour is returned as the result.
@@ -608,6 +611,9 @@ Public Class DMComboBox
             Case Else
                 MyBase.WndProc(m)
         End Select
+        Catch ex As Exception
+            MyBase.WndProc(m)
+        End Try
     End Sub
 
     Private Sub Me_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove

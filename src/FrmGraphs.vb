@@ -31,6 +31,8 @@ Friend Class FrmGraphs
 		Graph7.Text1 = "User Objects"
 		Graph8.Text1 = "Threads"
 		Graph9.Text1 = "CPU"
+		' The graphs keep no readings until plotting is switched on.
+		Plot(True)
 
 		' Queued messages are processed before the flag is set, so the events they raise still see
 		' it as False.

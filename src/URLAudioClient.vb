@@ -79,9 +79,10 @@ Public Class URLAudioClient
         _Host = s
         _URL = "rtsp://" & _Host & ":" & _Port & "/" & Path
 
-        ' Timing of the gap starts now, so a scanner that never sends is reported too.
+        ' Timing of the gap starts with the first client, so a scanner that never sends is
+        ' reported too; a rebuilt client carries on timing the same gap.
         Dim sw As Stopwatch = URLAudioSW
-        If sw IsNot Nothing Then sw.Restart()
+        If sw IsNot Nothing AndAlso Not sw.IsRunning Then sw.Start()
 
         _Thread = New Thread(AddressOf Run)
         _Thread.IsBackground = True

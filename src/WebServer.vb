@@ -25,7 +25,7 @@ Public Class WebServer : Implements IDisposable
     Private Const MAXQUEUEDBLOCKS As Integer = 200
 
     'Server running flag
-    Public _ServerRunning As Boolean
+    Private _ServerRunning As Boolean
 
     Public _ServerPort As Integer
 

@@ -37,9 +37,6 @@ Public Class WebServer_UserConnection : Implements IDisposable
     'Stream listener: MP3 blocks waiting to be written to this client
     Public AudioQueue As New BlockingCollection(Of Byte())
 
-    'Events raised by this class
-    Public Event ConnectionClose(ByVal sender As WebServer_UserConnection)
-
     ''' <summary>
     ''' User client connection manager constructor
     ''' </summary>
@@ -106,7 +103,7 @@ Public Class WebServer_UserConnection : Implements IDisposable
     End Function
 
     ''' <summary>
-    ''' Send byte data to client. Returns False (and raises ConnectionClose) when the write fails.
+    ''' Send byte data to client. Returns False when the write fails (the client has gone).
     ''' </summary>
     Public Function SendData(ByVal Data() As Byte) As Boolean
         If ClientStream Is Nothing Then Return False
@@ -114,8 +111,6 @@ Public Class WebServer_UserConnection : Implements IDisposable
             ClientStream.Write(Data, 0, Data.Length)
             Return True
         Catch ex As Exception
-            'Connection was probably closed, raise the connection closed event
-            RaiseEvent ConnectionClose(Me)
             Return False
         End Try
     End Function

@@ -111,6 +111,7 @@ Public Class AudioTests
             Dim Port As Integer = CType(L.LocalEndpoint, IPEndPoint).Port
             L.Stop()
             Find(Of TextBox)(Form, "TextBox8").Text = CStr(Port)
+            Form.TabControl1.SelectedTab = Form.TabPage2
             Find(Of Button)(Form, "Button6").PerformClick()
             Assert.True(WaitFor(Function() Form.WebServer1 IsNot Nothing))
 
@@ -225,21 +226,22 @@ Public Class AudioTests
     Public Sub InputDeviceChoiceStartsAndStopsCaptureForEachService()
         Dim Form As FrmMain = StartWithInput(MakeWav(22050, 2, 30, {1000, 16000}))
         Try
-            For Each Service In {New With {.Box = Form.ComboBox3, .Tab = Form.TabPage1, .Meter = Form.AudioMeter1, .Capture = New Func(Of WaveIn)(Function() Form.WaveInSC)},
-                                 New With {.Box = Form.ComboBox7, .Tab = Form.TabPage2, .Meter = Form.AudioMeter3, .Capture = New Func(Of WaveIn)(Function() Form.WaveInWS)}}
-                Form.TabControl1.SelectedTab = Service.Tab
-                Choose(Service.Box, "None")
-                Assert.Null(Service.Capture())
-                Choose(Service.Box, Device)
-                Assert.NotNull(Service.Capture())
-                Dim Meter As AudioMeterHort = Service.Meter
-                Assert.True(WaitFor(Function() Meter.Value > 0, 10))
-                Choose(Service.Box, "None")
-                Assert.Null(Service.Capture())
-            Next
+            StartAndStop(Form, Form.ComboBox3, Form.TabPage1, Form.AudioMeter1, Function() Form.WaveInSC)
+            StartAndStop(Form, Form.ComboBox7, Form.TabPage2, Form.AudioMeter3, Function() Form.WaveInWS)
         Finally
             StopProgram(Form)
         End Try
+    End Sub
+
+    Private Shared Sub StartAndStop(ByVal Form As FrmMain, ByVal Box As ComboBox, ByVal Tab As TabPage, ByVal Meter As AudioMeterHort, ByVal Capture As Func(Of WaveIn))
+        Form.TabControl1.SelectedTab = Tab
+        Choose(Box, "None")
+        Assert.Null(Capture())
+        Choose(Box, Device)
+        Assert.NotNull(Capture())
+        Assert.True(WaitFor(Function() Meter.Value > 0, 10))
+        Choose(Box, "None")
+        Assert.Null(Capture())
     End Sub
 
 End Class

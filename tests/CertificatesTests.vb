@@ -2,49 +2,38 @@ Option Compare Text
 
 Imports System.IO
 Imports System.Net
-Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Threading
 Imports Xunit
 
 ''' <summary>
 ''' The certificate jobs of the "Secure (HTTPS)" tab: a Let's Encrypt certificate from Debian's
-''' pebble ACME test server, which the Let's Encrypt test starts on loopback itself, a
-''' user-supplied PEM certificate with an encrypted key, and the auto-renewal check. Needs pebble,
-''' openssl, port 80 and MONO_IOMAP=all (the challenge folder is a backslash path).
+''' pebble ACME test server, which the Let's Encrypt test starts on loopback itself (the tests'
+''' App.config points the Certes stand-in at it), a user-supplied PEM certificate with an encrypted
+''' key, and the auto-renewal check. Needs pebble, openssl, port 80 and MONO_IOMAP=all (the
+''' challenge folder is a backslash path).
 ''' </summary>
 Public Class CertificatesTests
     Implements IDisposable
 
     Private Const Domain As String = "radio.example.com"
-    Private Shared ReadOnly WorkPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "certificates") & "/"
 
-    ''' <summary>
-    ''' The Certes stand-in takes its ACME directory from CERTES_ACME_DIRECTORY when first used, so
-    ''' it is pointed at pebble before anything touches Certificates; CERTES_ACME_CA is the CA of
-    ''' pebble's own TLS certificate, written by PebbleServer.
-    ''' </summary>
-    Shared Sub New()
-        Environment.SetEnvironmentVariable("CERTES_ACME_DIRECTORY", "https://localhost:14000/dir")
-        Environment.SetEnvironmentVariable("CERTES_ACME_CA", WorkPath & "ca.pem")
-        If Main.ProgramDataFilesPath = String.Empty Then Main.ProgramDataFilesPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
-        Directory.CreateDirectory(WorkPath)
-    End Sub
-
-    Private ReadOnly PfxFile As String = Main.ProgramDataFilesPath & "letsencrypt.pfx"
+    Private ReadOnly Form As FrmMain = StartProgram()
+    ''' <summary>The data folder as openssl needs it: the program's paths use backslashes.</summary>
+    Private ReadOnly WorkPath As String = Main.ProgramDataFilesPath.Replace("\", "/")
     Private ReadOnly LogFile As String = Main.ProgramDataFilesPath & "Web Server Certificates Log.txt"
-
     ''' <summary>
-    ''' Certificates works on Main.fMain, so each test gets a main form made on its own thread.
+    ''' Certificates fixes its file paths from the data folder of its first use in the process.
     ''' </summary>
+    Private ReadOnly PfxFile As String = CStr(GetType(Certificates).GetField("PathletsencryptCert", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
+
     Public Sub New()
-        Main.fMain = New FrmMain
-        Main.fMain.TextBox27.Text = Domain
-        File.Delete(LogFile)
+        Form.TextBox27.Text = Domain
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.fMain.Dispose()
+        StopProgram(Form)
     End Sub
 
     Friend Shared Sub OpenSsl(Arguments As String)
@@ -54,18 +43,22 @@ Public Class CertificatesTests
         End Using
     End Sub
 
+    Private Function LastLogLine() As String
+        Return File.ReadAllLines(LogFile).Last()
+    End Function
+
     <Fact>
     Public Sub NewLetsEncryptCertificateIsSavedAndShown()
         Assert.True(Certes.Acme.WellKnownServers.LetsEncryptV2.IsLoopback)
         File.Delete(PfxFile)
-        File.Delete(Main.ProgramDataFilesPath & "letsencrypt.key")
-        Main.fMain.RadioButton24.Checked = False
-        Main.fMain.RadioButton25.Checked = False
-        Main.fMain.RadioButton23.Checked = True
+        File.Delete(PfxFile.Replace(".pfx", ".key"))
+        Form.RadioButton24.Checked = False
+        Form.RadioButton25.Checked = False
+        Form.RadioButton23.Checked = True
 
-        Using New PebbleServer(WorkPath)
+        Using New PebbleServer(Path.Combine(BinFolder, "certificates") & "/")
             ' As in the program, the request's continuations run on this (UI) thread while it pumps
-            ' messages; the closing message box is dismissed by the timer.
+            ' messages; the timer dismisses the closing message box.
             Dim Previous As SynchronizationContext = SynchronizationContext.Current
             SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
             Dim Closer As New System.Windows.Forms.Timer With {.Interval = 200}
@@ -73,44 +66,38 @@ Public Class CertificatesTests
             Closer.Start()
             Try
                 Certificates.NewOrRenewLetsEncryptCertificate()
-                Dim Limit As Date = Now.AddSeconds(90)
-                Do Until Now > Limit OrElse (File.Exists(LogFile) AndAlso {"Acquir", "fail", "Canceled"}.Any(Function(Word) File.ReadAllText(LogFile).Contains(Word)))
-                    Application.DoEvents()
-                    Thread.Sleep(20)
-                Loop
+                WaitFor(Function() File.Exists(LogFile) AndAlso {"Acquir", "fail", "Canceled"}.Any(Function(Word) LastLogLine().Contains(Word)), 90)
             Finally
                 Closer.Dispose()
                 SynchronizationContext.SetSynchronizationContext(Previous)
             End Try
+        End Using
 
-            Assert.EndsWith("Successfully Acquired Certificate", File.ReadAllLines(LogFile).Last())
-            Assert.True(File.Exists(PfxFile))
-
-            Assert.True(Certificates.GetCertDetails())
-            Assert.Equal(Domain, Main.fMain.Label157.Text)
-            Assert.StartsWith("CN=Pebble Intermediate CA", Main.fMain.Label158.Text)
-            Using Cert As New X509Certificate2(PfxFile, String.Empty)
-                Assert.Equal(Cert.NotBefore.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Main.fMain.Label159.Text)
-                Assert.Equal(Cert.NotAfter.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Main.fMain.Label160.Text)
-                Assert.Equal(Math.Round(Cert.NotAfter.Subtract(Now).TotalDays) & " days", Main.fMain.Label149.Text)
-            End Using
+        Assert.EndsWith("Successfully Acquired Certificate", LastLogLine())
+        Assert.True(File.Exists(PfxFile))
+        Using Cert As New X509Certificate2(PfxFile, String.Empty)
+            Assert.Equal(Domain, Form.Label157.Text)
+            Assert.StartsWith("CN=Pebble Intermediate CA", Form.Label158.Text)
+            Assert.Equal(Cert.NotBefore.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Form.Label159.Text)
+            Assert.Equal(Cert.NotAfter.ToString(Main.MonthDayYearFormat & " " & Common_PS_RF.GetTimeFormat()), Form.Label160.Text)
+            Assert.Equal(Math.Round(Cert.NotAfter.Subtract(Now).TotalDays) & " days", Form.Label149.Text)
         End Using
     End Sub
 
     <Fact>
     Public Sub UserPemCertificateNeedsItsKeyPassword()
         OpenSsl("req -x509 -newkey rsa:2048 -subj /CN=user.example -days 30 -passout pass:secret -keyout """ & WorkPath & "user.key"" -out """ & WorkPath & "user.crt""")
-        Main.fMain.RadioButton23.Checked = False
-        Main.fMain.RadioButton25.Checked = False
-        Main.fMain.RadioButton24.Checked = True
-        Main.fMain.MyTextBox3DBorder4.Text = WorkPath & "user.crt"
-        Main.fMain.MyTextBox3DBorder5.Text = WorkPath & "user.key"
+        Form.RadioButton23.Checked = False
+        Form.RadioButton25.Checked = False
+        Form.RadioButton24.Checked = True
+        Form.MyTextBox3DBorder4.Text = WorkPath & "user.crt"
+        Form.MyTextBox3DBorder5.Text = WorkPath & "user.key"
 
-        Main.fMain.TextBox123.Text = "secret"
+        Form.TextBox123.Text = "secret"
         Certificates.GetCertDetails()
-        Assert.Equal("user.example", Main.fMain.Label157.Text)
+        Assert.Equal("user.example", Form.Label157.Text)
 
-        Main.fMain.TextBox123.Text = "wrong"
+        Form.TextBox123.Text = "wrong"
         Dim ex As Exception = Assert.Throws(Of Exception)(Function() Certificates.GetCertificate())
         Assert.Equal("Check private key password and private key file valid ", ex.Message)
     End Sub
@@ -118,12 +105,12 @@ Public Class CertificatesTests
     <Fact>
     Public Sub AutoRenewalSkipsACertificateWithMoreThanFiveDaysLeft()
         OpenSsl("req -x509 -newkey rsa:2048 -nodes -subj /CN=" & Domain & " -days 30 -keyout """ & WorkPath & "le.key"" -out """ & WorkPath & "le.crt""")
-        OpenSsl("pkcs12 -export -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -inkey """ & WorkPath & "le.key"" -in """ & WorkPath & "le.crt"" -out """ & PfxFile & """")
+        OpenSsl("pkcs12 -export -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -inkey """ & WorkPath & "le.key"" -in """ & WorkPath & "le.crt"" -out """ & PfxFile.Replace("\", "/") & """")
         Dim Written As Byte() = File.ReadAllBytes(PfxFile)
 
         Certificates.AutoRenewal(False)
 
-        Assert.EndsWith("Auto Renewal Let's Encrypt Certificate '" & Domain & "' not ready to be renewed. Expires in 30 days", File.ReadAllLines(LogFile).Last())
+        Assert.EndsWith("Auto Renewal Let's Encrypt Certificate '" & Domain & "' not ready to be renewed. Expires in 30 days", LastLogLine())
         Assert.Equal(Written, File.ReadAllBytes(PfxFile))
     End Sub
 
@@ -132,8 +119,9 @@ End Class
 ''' <summary>
 ''' Debian's pebble ACME server on 127.0.0.1:14000 (management 15000) with its mock DNS
 ''' (pebble-challtestsrv, 127.0.0.1:8053) answering 127.0.0.1 for every name, so HTTP-01 checks
-''' reach port 80 here. Its TLS certificate comes from a CA made here (ca.pem); pebble's issuing
-''' root and intermediate go into the user's Root and CA stores while it runs, so issued chains build.
+''' reach port 80 here. Its TLS certificate comes from a CA made here (ca.pem, which the tests'
+''' App.config names for the Certes stand-in); pebble's issuing root and intermediate go into the
+''' user's Root and CA stores while it runs, so issued chains build.
 ''' </summary>
 Public Class PebbleServer
     Implements IDisposable
@@ -151,6 +139,7 @@ Public Class PebbleServer
     End Sub
 
     Private Sub StartServers(WorkPath As String)
+        Directory.CreateDirectory(WorkPath)
         Dim Run As Action(Of String) = AddressOf CertificatesTests.OpenSsl
         Run("req -x509 -newkey rsa:2048 -nodes -subj ""/CN=pebble test CA"" -days 30 -keyout """ & WorkPath & "ca.key"" -out """ & WorkPath & "ca.pem""")
         Run("req -newkey rsa:2048 -nodes -subj /CN=localhost -keyout """ & WorkPath & "key.pem"" -out """ & WorkPath & "cert.csr""")

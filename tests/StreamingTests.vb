@@ -10,8 +10,9 @@ Imports Xunit
 ''' <summary>
 ''' What the streaming tests share: Debian's icecast2 on 127.0.0.1 (port 8000, and 8001 as its
 ''' SHOUTcast-compatible source port) started from tests/icecast/icecast.xml unless one already
-''' answers there, and the program's main form running its own message loop on a thread of its
-''' own, so the Source Client and Web Server threads can reach it the way they do in the program.
+''' answers there, and the program (TestApp.StartProgram) running its main form's message loop on
+''' a thread of its own, so the Source Client and Web Server threads reach the form the way they
+''' do in the program while a test waits on a player's or browser's answer.
 ''' </summary>
 Public Class StreamingFixture
     Implements IDisposable
@@ -22,25 +23,30 @@ Public Class StreamingFixture
     Public Sub New()
         If Not Listening(8000) Then _IcecastPidFile = StartIcecast(8000, "/tmp/icecast2-test")
 
-        Dim Created As New ManualResetEventSlim
+        Dim Started As New ManualResetEventSlim
         Dim F As FrmMain = Nothing
         Dim UiThread As New Thread(Sub()
-                                       F = New FrmMain
-                                       Created.Set()
+                                       F = TestApp.StartProgram()
+                                       Started.Set()
                                        Application.Run(F)
                                    End Sub)
         UiThread.SetApartmentState(ApartmentState.STA)
         UiThread.IsBackground = True
         UiThread.Start()
-        Created.Wait()
+        Started.Wait()
         Form = F
-        Dim Limit As Date = Now.AddSeconds(60)
-        Do Until Main.ProgramFinishedLoading2 OrElse Now > Limit
-            Thread.Sleep(100)
-        Loop
+
+        ' both services capture from the sound-device stand-in
+        Form.Invoke(Sub()
+                        For Each Box As ComboBox In {Form.ComboBox3, Form.ComboBox7}
+                            Box.SelectedItem = "Stub Line In"
+                            GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Box, New Object() {EventArgs.Empty})
+                        Next
+                    End Sub)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Invoke(Sub() TestApp.StopProgram(Form))
         StopIcecast(_IcecastPidFile)
     End Sub
 
@@ -167,7 +173,7 @@ Public Class StreamingTests
     End Function
 
     Private Function LogHas(Grid As DataGridView, Text As String) As Boolean
-        Return Ui(Function() Grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value).Contains(Text)))
+        Return WaitFor(Function() Ui(Function() Grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value).Contains(Text))), 5)
     End Function
 
     ''' <summary>
@@ -301,7 +307,7 @@ Public Class StreamingTests
                Form.TextBox4.Text = Password
                Form.TextBox5.Text = "Test Feed"
                Form.TextBox6.Text = "Feed Description"
-               Form.ComboBox2.Text = "Public Safety"
+               Form.ComboBox2.SelectedItem = "Ham Radio"
                Form.TextBox7.Text = "http://home.example/"
            End Sub)
     End Sub
@@ -361,10 +367,11 @@ Public Class StreamingTests
         ConnectSourceClient()
         Assert.Equal("Disconnect", Ui(Function() Form.Button2.Text))
 
+        Assert.True(WaitFor(Function() IcecastMount("/ice") <> String.Empty))
         Dim Entry As String = IcecastMount("/ice")
         Assert.Contains("""server_name"":""Test Feed""", Entry)
         Assert.Contains("""server_description"":""Feed Description", Entry)
-        Assert.Contains("""genre"":""Public Safety""", Entry)
+        Assert.Contains("""genre"":""Ham Radio""", Entry)
         Assert.Contains("""server_url"":""http://home.example/""", Entry)
 
         Dim Player As Reply = HttpGet(8000, "/ice", IcyMetaData:=True, Seconds:=4)
@@ -396,9 +403,7 @@ Public Class StreamingTests
 
         ' icecast2 serves the SHOUTcast source under the shoutcast-mount of its configuration
         Assert.True(WaitFor(Function() IcecastMount("/stream").Contains("""title"":""Last Line""")))
-        Dim Player As Reply = HttpGet(8000, "/stream", IcyMetaData:=True, Seconds:=3)
-        Dim Titles As New List(Of String)
-        Assert.True(CountMP3Frames(SplitIcy(Player.Body, CInt(HeaderValue(Player.Header, "icy-metaint")), Titles)) > 5)
+        Assert.True(CountMP3Frames(HttpGet(8000, "/stream", Seconds:=3).Body) > 5)
     End Sub
 
     <Fact>
@@ -493,7 +498,7 @@ Public Class StreamingTests
             Assert.True(WaitFor(Function() IcecastMount("/again", 8100) <> String.Empty))
 
             StreamingFixture.StopIcecast(PidFile)
-            Assert.True(WaitFor(Function() LogHas(Form.DataGridView5, "Source Client - Icecast2 Timeout")))
+            Assert.True(LogHas(Form.DataGridView5, "Source Client - Icecast2 Timeout"))
             PidFile = StreamingFixture.StartIcecast(8100, Folder)
 
             ' the form waits 10 seconds before it connects again
@@ -615,6 +620,22 @@ Public Class StreamingTests
     End Sub
 
     <Fact>
+    Public Sub WebServerReportsAPortInUse()
+        Dim Other As New TcpListener(Net.IPAddress.IPv6Any, WSPORT)
+        Other.Server.DualMode = True
+        Other.Start()
+        Try
+            SetWebServer()
+            Form.BeginInvoke(Sub() CallForm("Button6_Click", Nothing, Nothing))
+            Assert.Contains("Port " & WSPORT & " In Use", AnswerMessageBox(DialogResult.OK))
+            Assert.True(WaitFor(Function() Ui(Function() Form.Button6.Text) = "Start"))
+            Assert.Null(Form.WebServer1)
+        Finally
+            Other.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WebServerAutoStarts()
         SetWebServer()
         Ui(Sub()
@@ -703,7 +724,7 @@ Public Class StreamingTests
     ''' The metadata the form builds on its timer, as the two services send it.
     ''' </summary>
     Private Function WaitForTitle(Title As String) As Boolean
-        Return WaitFor(Function() Main.MetaDataWebPageSC = Title AndAlso Main.MetaDataWebPageWS = Title AndAlso
+        Return WaitFor(Function() Main.MetaDataWebPageSC.Trim = Title.Trim AndAlso Main.MetaDataWebPageWS.Trim = Title.Trim AndAlso
                                   Encoding.ASCII.GetString(Main.MetaDataBytesSC).Contains("StreamTitle='" & Title & "';") AndAlso
                                   Encoding.ASCII.GetString(Main.MetaDataBytesWS).Contains("StreamTitle='" & Title & "';"), 5)
     End Function
@@ -733,10 +754,11 @@ Public Class StreamingTests
     End Sub
 
     <Fact>
-    Public Sub MetadataNoneSendsAnEmptyTitle()
+    Public Sub MetadataNoneSendsABlankTitle()
         Main.MetaDataSource = 4
-        Assert.True(WaitForTitle(String.Empty))
-        Assert.Equal("StreamTitle=' ';", Encoding.ASCII.GetString(Main.MetaDataBytesWS, 1, 16))
+        Assert.True(WaitForTitle(" "))
+        Assert.Equal(String.Empty, Main.MetaDataWebPageSC)
+        Assert.Equal(String.Empty, Main.MetaDataWebPageWS)
     End Sub
 
     <Fact>

@@ -11,6 +11,10 @@ Imports System.Threading
 ''' </summary>
 Public Module TestApp
 
+    ''' <summary>Exceptions that reached the UI thread's handler, where the program shows its dialog.</summary>
+    Public ReadOnly Errors As New List(Of Exception)
+    Private HandlerAdded As Boolean
+
     ''' <summary>Folder of the program and its stand-ins: the test output folder.</summary>
     Public ReadOnly Property BinFolder As String
         Get
@@ -45,6 +49,17 @@ Public Module TestApp
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", If(DataRoot, NewDataRoot()))
         Main.ProgramClosing = False
         Main.ProgramFinishedLoading = False
+        ' Closing the form disposes these shared pens, as the program ends after it; a test host
+        ' starts the program again.
+        Main.Type_1_Pen = New Pen(Color.Black, 1)
+        Main.Type_3_Pen = New Pen(Color.Black, 3)
+        Main.Type_4_Pen = New Pen(Color.Black, 4)
+        Main.Type_1_SB = New SolidBrush(Color.Black)
+        Main.Type_2_SB = New SolidBrush(Color.White)
+        If Not HandlerAdded Then
+            AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
+            HandlerAdded = True
+        End If
         Dim Form As New FrmMain
         Form.Show()
         Application.DoEvents()

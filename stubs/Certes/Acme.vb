@@ -1,6 +1,7 @@
 ' A stand-in for the Certes ACME client library: account, order, authorization and challenge
 ' contexts over RFC 8555, and the downloaded certificate chain.
 
+Imports System.Configuration
 Imports System.IO
 Imports System.Threading
 Imports Org.BouncyCastle.OpenSsl
@@ -8,15 +9,16 @@ Imports Org.BouncyCastle.OpenSsl
 Namespace Certes.Acme
 
     ''' <summary>
-    ''' ACME directory addresses. CERTES_ACME_DIRECTORY, when set, points LetsEncryptV2 at another
-    ''' ACME server such as a local pebble (e.g. https://localhost:14000/dir).
+    ''' ACME directory addresses. The appSettings key CertesAcmeDirectory of the program's .config
+    ''' file, when present, points LetsEncryptV2 at another ACME server such as a local pebble
+    ''' (e.g. https://localhost:14000/dir).
     ''' </summary>
     Public NotInheritable Class WellKnownServers
 
         Private Sub New()
         End Sub
 
-        Public Shared ReadOnly LetsEncryptV2 As Uri = New Uri(If(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CERTES_ACME_DIRECTORY")), "https://acme-v02.api.letsencrypt.org/directory", Environment.GetEnvironmentVariable("CERTES_ACME_DIRECTORY")))
+        Public Shared ReadOnly LetsEncryptV2 As Uri = New Uri(If(ConfigurationManager.AppSettings("CertesAcmeDirectory"), "https://acme-v02.api.letsencrypt.org/directory"))
 
     End Class
 

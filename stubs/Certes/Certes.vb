@@ -1,6 +1,7 @@
 ' A stand-in for the Certes ACME client library: only the members the program calls, written from
 ' its callers. It talks real ACME (RFC 8555) with ES256-signed JWS requests over HTTPS.
 
+Imports System.Configuration
 Imports System.IO
 Imports System.Net
 Imports System.Net.Security
@@ -255,15 +256,16 @@ Namespace Certes
 
         ''' <summary>
         ''' Normal certificate checks, except that a server certificate issued by the CA in the PEM
-        ''' file named by CERTES_ACME_CA (a local test ACME server such as pebble) is accepted too.
+        ''' file named by the appSettings key CertesAcmeCA (relative to the program folder) is
+        ''' accepted too: the TLS certificate of a local test ACME server such as pebble.
         ''' </summary>
         Private Shared Function CheckServerCertificate(sender As Object, Certificate As X509Certificate, Chain As X509Chain, Errors As SslPolicyErrors) As Boolean
             If Errors = SslPolicyErrors.None Then Return True
-            Dim CaFile = Environment.GetEnvironmentVariable("CERTES_ACME_CA")
-            If String.IsNullOrEmpty(CaFile) OrElse (Errors And SslPolicyErrors.RemoteCertificateNameMismatch) <> 0 Then Return False
+            Dim CaFile = ConfigurationManager.AppSettings("CertesAcmeCA")
+            If CaFile Is Nothing OrElse (Errors And SslPolicyErrors.RemoteCertificateNameMismatch) <> 0 Then Return False
             Try
                 Dim Parser As New Org.BouncyCastle.X509.X509CertificateParser
-                Dim Ca = Parser.ReadCertificate(File.ReadAllBytes(CaFile))
+                Dim Ca = Parser.ReadCertificate(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, CaFile)))
                 Dim Server = Parser.ReadCertificate(Certificate.GetRawCertData())
                 Server.CheckValidity()
                 Server.Verify(Ca.GetPublicKey())

@@ -14,7 +14,7 @@ Imports System.Threading
 ''' --udp answers the same commands over UDP at that address, as a network scanner does, and the
 ''' network auto-detect query "SUS,UNIDEN,SCANNER". --rtsp serves the scanner's audio: an RTSP
 ''' session whose RTP stream is G.711 u-law, 8000 Hz mono, from the WAV file or a 1 kHz tone;
-''' --rtp-stop stops the RTP packets that many seconds after PLAY (a loss of audio). The
+''' --rtp-stop stops the RTP packets that many seconds after the start (a lasting loss of audio). The
 ''' channel on the display changes every hold + gap seconds; the squelch is open for hold seconds.
 ''' </summary>
 Module Program

@@ -157,7 +157,11 @@ Public Class Scanner
             If Command = Chr(2) & "L" & Chr(3) & "O" Then Return GreFrame(Ch, Active)
             Return String.Empty
         End If
-        If Kind = Family.HomePatrol AndAlso Command.StartsWith("RMT" & vbTab & "STATUS") Then Return HomePatrolStatus(Ch, Active) & vbCr
+        If Kind = Family.HomePatrol Then
+            If Command.StartsWith("RMT" & vbTab & "STATUS") Then Return HomePatrolStatus(Ch, Active) & vbCr
+            If Command = "MDL" Then Return "MDL," & Model & vbCr
+            Return "ERR" & vbCr
+        End If
 
         Dim Name As String = Command.Split(","c)(0).Trim
         Select Case Kind
