@@ -607,9 +607,9 @@ Module Common_PS_RF
             Main.MetaDataBytesWS = GetMetaDataBytes(Build_WS)
 
             If Main.fMain.TabControl1.SelectedTab Is Main.fMain.TabPage2 Then
-                Main.fMain.StatusStrip1.Items(0).Text = "    Web Server Metadata: " & Build_Web
+                Main.fMain.StatusStrip1.Items(0).Text = "    Web Server Metadata: " & Build_WS
             Else
-                Main.fMain.StatusStrip1.Items(0).Text = "    Source Client Metadata: " & Build_WS
+                Main.fMain.StatusStrip1.Items(0).Text = "    Source Client Metadata: " & Build_Web
             End If
         Catch ex As Exception
             Main.MetaDataWebPageSC = String.Empty

@@ -970,6 +970,9 @@ Public Class WaveIn
         If Not Me.disposedValue Then
             ' Lets every remaining cleanup step run even if an earlier one fails.
             On Error Resume Next
+            ' Set first: the DoEvents below can run a handler that disposes this capture again,
+            ' which would free the buffers twice.
+            Me.disposedValue = True
 
             ' Free other state (managed objects).
             ' Free your own state (unmanaged objects).
