@@ -47,7 +47,8 @@ Public Class MyMessageBoxForm
 			Me.Button2.Font = Me.Font
 			Me.Button3.Font = Me.Font
 			Me.Label1.Text = caption
-			Me.RichTextBox1.Text = text
+			' Mono's RichTextBox breaks lines only at LF.
+			Me.RichTextBox1.Text = text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
 			Me.StartPosition = FormStartPosition.CenterParent
 			Me.TopMost = True
 			' This must run after SetDialogIcon, SetDialogButtons and the setting of _fontsize. It

@@ -72,6 +72,8 @@ Public Class WaveIn
     End Sub
 
     Private _QueueThread As System.Threading.Thread
+    Private _URLAudioPtr As IntPtr
+    Private ReadOnly _URLAudioLock As New Object
     Private _LastMeterCode As Integer
     Private _LastMeterData As Integer()
 
@@ -106,6 +108,10 @@ Public Class WaveIn
         End Try
 
         If _DeviceID = -2 Then
+            ' URL audio has no device: URLAudioClient hands over its blocks.
+            _URLAudioPtr = Marshal.AllocHGlobal(_BufferSize * 2)
+            _Running = True
+            AddHandler URLAudioClient.AudioReceived, AddressOf URLAudioReceived
             Return
         End If
 
@@ -173,6 +179,25 @@ Public Class WaveIn
         If _LastMeterData IsNot Nothing Then
             RaiseEvent UpdateGUI(_LastMeterCode, _LastMeterData)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A block of URL audio (mono): each sample goes to both channels of the stereo block that
+    ''' WaveProcess reads, as a sound card opened in stereo delivers it.
+    ''' </summary>
+    Private Sub URLAudioReceived(ByVal Buffer As Short())
+        SyncLock _URLAudioLock
+            If Not _Running OrElse _URLAudioPtr = IntPtr.Zero Then
+                Return
+            End If
+            Dim Samples(_BufferSize - 1) As Short
+            For i As Integer = 0 To Math.Min(Buffer.Length, _BufferSize \ 2) - 1
+                Samples(2 * i) = Buffer(i)
+                Samples(2 * i + 1) = Buffer(i)
+            Next
+            Marshal.Copy(Samples, 0, _URLAudioPtr, _BufferSize)
+            WaveProcess(_URLAudioPtr)
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -980,6 +1005,27 @@ Public Class WaveIn
 
             _Running = False
             Application.DoEvents()
+            ' The capture thread has to leave its loop before the buffers go, or it can queue one
+            ' again after waveInReset and the device would fill freed memory. Events are pumped
+            ' meanwhile, as the thread may be waiting on the form.
+            If _QueueThread IsNot Nothing Then
+                For Wait As Integer = 1 To 300
+                    If _QueueThread.Join(10) Then Exit For
+                    Application.DoEvents()
+                Next
+            End If
+
+            ' A URL block being processed may be waiting on the form, so events are pumped until
+            ' it is done with the block memory.
+            RemoveHandler URLAudioClient.AudioReceived, AddressOf URLAudioReceived
+            Do Until Threading.Monitor.TryEnter(_URLAudioLock, 10)
+                Application.DoEvents()
+            Loop
+            If _URLAudioPtr <> IntPtr.Zero Then
+                Marshal.FreeHGlobal(_URLAudioPtr)
+                _URLAudioPtr = IntPtr.Zero
+            End If
+            Threading.Monitor.Exit(_URLAudioLock)
 
             If _ConvertPCMToMP3 IsNot Nothing Then
                 _ConvertPCMToMP3.Dispose()

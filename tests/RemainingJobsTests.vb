@@ -156,9 +156,9 @@ Public Class RemainingJobsTests
         Form.ComboBox45.SelectedIndex = 1
         StopProgram(Form)
 
+        Errors.Clear()
         Form = StartProgram(Root)
         Try
-            Errors.Clear()
             Assert.True(Main.IsDarkMode)
             ShowEveryTab(Form, Form)
             Assert.Equal(DMColors.Background, Form.ComboBox45.BackColor)

@@ -95,7 +95,7 @@ Public Class ScannerTests
 
     ''' <summary>Settings for a scanner on serial port Port.</summary>
     Private Shared Function Serial(ByVal Model As String, ByVal Port As Integer, ParamArray More() As String) As String()
-        Return {"[SCANNER TYPE]=" & Model, "[COMM PORT]=" & Port, "[BAUD RATE]=115200", "[METADATA SOURCE]=1"}.Concat(More).ToArray
+        Return {"[SCANNER TYPE]=" & Model, "[COMM PORT]=" & Port, "[METADATA SOURCE]=1"}.Concat(More).ToArray
     End Function
 
     ''' <summary>Lets the form poll until the scanner reports Channel as active.</summary>

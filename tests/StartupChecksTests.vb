@@ -29,14 +29,14 @@ Public Class StartupChecksTests
     End Function
 
     ''' <summary>
-    ''' Runs Action on the first open form of type T once it appears, from a timer that ticks inside
-    ''' the modal loops and DoEvents calls the program runs.
+    ''' Runs Action on the first open form of type T once Ready holds for it, from a timer that
+    ''' ticks inside the modal loops and DoEvents calls the program runs.
     ''' </summary>
-    Private Shared Function WhenOpen(Of T As Form)(ByVal Action As Action(Of T)) As System.Windows.Forms.Timer
-        Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 200}
+    Private Shared Function WhenOpen(Of T As Form)(ByVal Ready As Func(Of T, Boolean), ByVal Action As Action(Of T)) As System.Windows.Forms.Timer
+        Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Tmr.Tick, Sub()
                                  Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault
-                                 If F IsNot Nothing AndAlso F.Visible Then
+                                 If F IsNot Nothing AndAlso F.Visible AndAlso Ready(F) Then
                                      Tmr.Stop()
                                      Action(F)
                                  End If
@@ -55,8 +55,8 @@ Public Class StartupChecksTests
         Dim Newest As String = Nothing
         Dim Message As String = Nothing
         Dim Tmr = WhenOpen(Of FrmCheckNewestVersion)(
+            Function(F) F.Label4.Text <> "Checking...",
             Sub(F)
-                WaitFor(Function() F.Label4.Text <> "Checking...", 30)
                 Newest = F.Label4.Text
                 Message = F.Label5.Text
                 F.Button2.PerformClick()
@@ -109,8 +109,8 @@ Public Class StartupChecksTests
             "[INTERNET CHECK ADDRESS]=http://127.0.0.1:" & FreePort() & "/")
         Dim Waiting As String = Nothing
         Dim Tmr = WhenOpen(Of FrmSplash)(
+            Function(F) F.Button4.Visible AndAlso F.Label5.Text <> String.Empty,
             Sub(F)
-                WaitFor(Function() F.Button4.Visible AndAlso F.Label5.Text <> String.Empty, 30)
                 Waiting = If(F.Label5.Visible, F.Label5.Text, Nothing)
                 F.Button4.PerformClick()
             End Sub)
@@ -136,6 +136,7 @@ Public Class StartupChecksTests
         Dim Form As FrmMain = StartProgram()
         Dim Shown As String = Nothing
         Dim Tmr = WhenOpen(Of FrmUnhandledExceptionDialog)(
+            Function(F) True,
             Sub(F)
                 Shown = F.TextBox1.Text
                 If F.Button2.Visible Then F.Button2.PerformClick()
