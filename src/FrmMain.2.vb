@@ -220,7 +220,7 @@ Partial Public Class FrmMain
         ReadBroadcastLockoutFile(ProgramDataFilesPath & "Broadcast Lockout - Web Server.txt", BroadcastLockoutListWS)
 
         fwatcherBroadcastLockoutSC = New FileSystemWatcher
-        fwatcherBroadcastLockoutSC.Path = ProgramDataFilesPath
+        fwatcherBroadcastLockoutSC.Path = ProgramDataFilesPath.Replace("\", IO.Path.DirectorySeparatorChar) ' Mono watches nothing on a path written with backslashes
         fwatcherBroadcastLockoutSC.Filter = "Broadcast Lockout - Source Client.txt"
         ' Only Changed and Deleted are hooked, and both go to the same handler, which therefore
         ' has to cope with the file being missing; watcher events arrive on a pool thread.
@@ -229,7 +229,7 @@ Partial Public Class FrmMain
         fwatcherBroadcastLockoutSC.EnableRaisingEvents = True
 
         fwatcherBroadcastLockoutWS = New FileSystemWatcher
-        fwatcherBroadcastLockoutWS.Path = ProgramDataFilesPath
+        fwatcherBroadcastLockoutWS.Path = ProgramDataFilesPath.Replace("\", IO.Path.DirectorySeparatorChar) ' Mono watches nothing on a path written with backslashes
         fwatcherBroadcastLockoutWS.Filter = "Broadcast Lockout - Web Server.txt"
         AddHandler fwatcherBroadcastLockoutWS.Changed, AddressOf BroadcastLockoutFileChangedWS
         AddHandler fwatcherBroadcastLockoutWS.Deleted, AddressOf BroadcastLockoutFileChangedWS

@@ -534,7 +534,7 @@ Partial Public Class FrmMain
                 ' deletions share one handler. EnableRaisingEvents is set last, after both
                 ' handlers are attached.
                 fwatcherUIDLookup = New IO.FileSystemWatcher
-                fwatcherUIDLookup.Path = ProgramDataFilesPath
+                fwatcherUIDLookup.Path = ProgramDataFilesPath.Replace("\", IO.Path.DirectorySeparatorChar) ' Mono watches nothing on a path written with backslashes
                 fwatcherUIDLookup.Filter = "UID Lookup.txt"
                 AddHandler fwatcherUIDLookup.Changed, AddressOf UIDLookupFileChanged
                 AddHandler fwatcherUIDLookup.Deleted, AddressOf UIDLookupFileChanged
@@ -576,7 +576,7 @@ Partial Public Class FrmMain
                 End If
 
                 fwatcherChannelLookup = New IO.FileSystemWatcher
-                fwatcherChannelLookup.Path = ProgramDataFilesPath
+                fwatcherChannelLookup.Path = ProgramDataFilesPath.Replace("\", IO.Path.DirectorySeparatorChar) ' Mono watches nothing on a path written with backslashes
                 fwatcherChannelLookup.Filter = "Channel Lookup.txt"
                 AddHandler fwatcherChannelLookup.Changed, AddressOf ChannelLookupFileChanged
                 AddHandler fwatcherChannelLookup.Deleted, AddressOf ChannelLookupFileChanged

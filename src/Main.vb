@@ -43,7 +43,8 @@ Friend Module Main
     Public ShowPasswords As Boolean
     Public Flash As Boolean
     Public StopWatch1 As New Stopwatch
-    Public StopWatch3 As New Stopwatch
+    ''' <summary>Time since the scanner last answered; it runs from the start, so a scanner that is off at start is reconnected too.</summary>
+    Public StopWatch3 As Stopwatch = Stopwatch.StartNew
     ''' <summary>Address "Get My IP" asks for the outside address ([GET MY IP ADDRESS] in the settings file).</summary>
     Public GetMyIPAddress As String = "http://icanhazip.com/"
     ''' <summary>Address opened to test the internet connection ([INTERNET CHECK ADDRESS] in the settings file).</summary>

@@ -82,16 +82,39 @@ Public Class ScannerTests
         Return Port
     End Function
 
-    ''' <summary>Starts the program with these settings lines in a fresh data folder.</summary>
-    Private Shared Function StartWith(ParamArray Lines() As String) As FrmMain
+    ''' <summary>A fresh data folder holding these settings lines; returns its root.</summary>
+    Private Shared Function NewData(ParamArray Lines() As String) As String
         Dim Root As String = NewDataRoot()
         Dim Settings As New List(Of String)(Lines)
         Settings.AddRange({"[START UP WAIT FOR INTERNET CONNECTION]=False", "[CHECK FOR NEWER VERSION]=False", "[START UP DISPLAY CHECK]=False"})
-        File.WriteAllLines(Path.Combine(Root, "VirtualStore", Application.StartupPath.Substring(3), Main.ProgramName & ".cfg"), Settings)
+        File.WriteAllLines(DataFile(Root, Main.ProgramName & ".cfg"), Settings)
+        Return Root
+    End Function
+
+    ''' <summary>A file of the data folder under Root.</summary>
+    Private Shared Function DataFile(ByVal Root As String, ByVal Name As String) As String
+        Return Path.Combine(Root, "VirtualStore", Application.StartupPath.Substring(3), Name)
+    End Function
+
+    ''' <summary>Starts the program on the data folder under Root.</summary>
+    Private Shared Function StartIn(ByVal Root As String) As FrmMain
+        ' The scanner data is global; a fresh one shows only what this program instance polls.
+        Main.ScannerData1 = New ScannerData
         Dim Form As FrmMain = StartProgram(Root)
         WaitFor(Function() Main.ProgramFinishedLoading)
         Return Form
     End Function
+
+    ''' <summary>Starts the program with these settings lines in a fresh data folder.</summary>
+    Private Shared Function StartWith(ParamArray Lines() As String) As FrmMain
+        Return StartIn(NewData(Lines))
+    End Function
+
+    ''' <summary>Clicks a button as the user does, also on a tab not shown.</summary>
+    Private Shared Sub Click(ByVal Button As Button)
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Button, New Object() {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
 
     ''' <summary>Settings for a scanner on serial port Port.</summary>
     Private Shared Function Serial(ByVal Model As String, ByVal Port As Integer, ParamArray More() As String) As String()
@@ -131,6 +154,7 @@ Public Class ScannerTests
         Try
             Form.ComboBox11.Text = "BC898T"
             Assert.Equal({"57600", "38400", "19200"}, Form.ComboBox13.Items.Cast(Of String).ToArray)
+            Assert.Contains("%F", Find(Of Label)(Form, "Label132").Text)
             Dim Lookup As String = Main.ProgramDataFilesPath & "Channel Lookup.txt"
             Assert.True(File.Exists(Lookup))
             File.AppendAllText(Lookup, "154.43 Fire Dispatch" & vbCrLf)
@@ -155,10 +179,10 @@ Public Class ScannerTests
     <InlineData("BC780XLT", "154.4300")>
     <InlineData("BC785D", "154.4300")>
     <InlineData("SDS200", "154.430000")>
-    <InlineData("HomePatrol1", "154.4300")>
+    <InlineData("HomePatrol-1", "154.4300")>
     <InlineData("PSR500", "154.4300")>
     Public Sub LiveDataOfEachFamily(ByVal Model As String, ByVal Frequency As String)
-        Using Scanner As New StandIn(Model, {FireDispatch}, 70)
+        Using Scanner As New StandIn(Model.Replace("-", ""), {FireDispatch}, 70)
             Dim Form As FrmMain = StartWith(Serial(Model, 70, "[CUSTOM CAPTION]=%C"))
             Try
                 Assert.True(ShowsChannel("Fire Dispatch"), Model & ": " & Main.ScannerData1.ChannelName)
@@ -218,9 +242,10 @@ Public Class ScannerTests
     <Fact>
     Public Sub UnitIDIsLookedUpForTheMetadata()
         Using Scanner As New StandIn("BCD996XT", {PDNorth}, 72)
-            Dim Form As FrmMain = StartWith(Serial("BCD996XT", 72, "[METADATA CUSTOM FORMAT]=%C %U2"))
+            Dim Root As String = NewData(Serial("BCD996XT", 72, "[METADATA CUSTOM FORMAT]=%C %U2"))
+            File.WriteAllLines(DataFile(Root, "UID Lookup.txt"), {"# UID LOOKUP FILE", "# Range of UIDs accepted. Use the keyword TO", "# 40000 TO 64000 LOGTEXT=Central Division", "4021 LOGTEXT=Car 54"})
+            Dim Form As FrmMain = StartIn(Root)
             Try
-                File.AppendAllText(Main.ProgramDataFilesPath & "UID Lookup.txt", "4021 LOGTEXT=Car 54" & vbCrLf)
                 Assert.True(WaitFor(Function() Main.ScannerData1.UID2 = "Car 54", 20), Main.ScannerData1.UID1 & "/" & Main.ScannerData1.UID2)
                 Assert.Equal("1234", Main.ScannerData1.TalkGroup)
                 Assert.True(WaitFor(Function() Main.MetaDataWebPageSC = "PD North Car 54", 10), Main.MetaDataWebPageSC)
@@ -265,7 +290,7 @@ Public Class ScannerTests
             Try
                 Assert.True(ShowsChannel("Fire Dispatch"))
                 Form.Test_ComboBox1.Text = "MDL"
-                Find(Of Button)(Form, "Test_Button21").PerformClick()
+                Click(Find(Of Button)(Form, "Test_Button21"))
                 Assert.Contains("MDL,BCD996XT", Form.Test_TextBox3.Text)
                 Assert.Contains("GLG,01544300,NFM", File.ReadAllText(Main.ProgramDataFilesPath & "Scanner Data.txt"))
             Finally
@@ -373,6 +398,9 @@ Public Class ScannerTests
             Try
                 Dim Dialog As New FrmAutoDetectIPScanners(String.Empty)
                 Dialog.Show(Form)
+                Application.DoEvents()
+                ' Activated starts the search where a window manager activates the window.
+                Dialog.Button1.PerformClick()
                 Assert.True(WaitFor(Function() Dialog.DataGridView19.Rows.Count > 0 AndAlso Dialog.Button1.Enabled, 15))
                 Assert.Equal("SDS200", Dialog.DataGridView19.Rows(0).Cells(0).Value)
                 Assert.Equal("127.0.0.1", Dialog.DataGridView19.Rows(0).Cells(2).Value)

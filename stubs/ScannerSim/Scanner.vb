@@ -190,7 +190,7 @@ Public Class Scanner
                 Line = If(Active AndAlso Ch.Trunked, "ID S " & Ch.TalkGroup.PadLeft(6, "0"c) & " " & Freq8(Ch.Frequency), "ID S ------ --------")
             Case "RIF"
                 ' Radio information: model and a block of settings the program does not read.
-                Line = Pad("RIF " & Model & " " & String.Join(" ", Enumerable.Repeat("00", 60)), 220)
+                Line = Pad("RIF " & Model & " " & String.Join(" ", Enumerable.Repeat("00", 80)), 240)
             Case "QUF", "DMF" : Line = "OK"
             Case "MD" : Line = "MD" & If(Ch.Trunked, "12", "02")
             Case "SQ" : Line = If(Active, "+", "-")
@@ -225,7 +225,7 @@ Public Class Scanner
             If(Active, If(Ch.Trunked, "ID:" & Ch.TalkGroup, Ch.ChannelName), "Scanning..."),
             Inv(Ch.Frequency, "0000.0000") & " " & Ch.Modulation,
             If(Active AndAlso Ch.UID <> String.Empty, "UID: " & Ch.UID, ""),
-            ""}
+            If(Array.IndexOf(ScanIconModels, Model.ToUpperInvariant) > -1, ChrW(&HCD) & ChrW(&HCE) & ChrW(&HCF), "")}
         Dim SB As New StringBuilder("STS," & If(Kind = Family.StsGlg, "011000", "0111110"))
         For Each L As String In Lines
             SB.Append("," & Pad(L, 16) & "," & Pad("", 16))
@@ -233,6 +233,9 @@ Public Class Scanner
         SB.Append("," & If(Active, "1", "0") & ",0,0,0,3,BLUE,2")
         Return SB.ToString
     End Function
+
+    ''' <summary>Models whose sixth display line carries the scan-mode icon (three graphic characters).</summary>
+    Private Shared ReadOnly ScanIconModels As String() = {"BC125AT", "UBC125XLT", "UBC126AT", "BCD160DN", "BCD260DN", "UBCD160DN", "UBCD260DN"}
 
     ''' <summary>GLG: frequency or talkgroup, modulation, attenuator, tone code, names, squelch, mute, tags, NAC.</summary>
     Private Function Glg(ByVal Ch As Channel, ByVal Active As Boolean) As String
