@@ -13,10 +13,12 @@ Public Class RadioReferenceTests
     Implements IDisposable
 
     ''' <summary>
-    ''' Read before anything builds a web service client (see RRWebService: on Mono that hides a
-    ''' test run's .config file).
+    ''' Read from the test run's .config file itself: once a web service client is built, Mono's
+    ''' test host no longer reads it through AppSettings.
     ''' </summary>
-    Private Shared ReadOnly Port As Integer = New Uri(ConfigurationSettings.AppSettings("RRWebServiceUrl")).Port
+    Private Shared ReadOnly Port As Integer = New Uri(System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(
+        New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile},
+        System.Configuration.ConfigurationUserLevel.None).AppSettings.Settings("RRWebServiceUrl").Value).Port
 
     Private ReadOnly _DataFile As String = Path.GetTempFileName
     Private ReadOnly _Service As Process

@@ -165,11 +165,15 @@ Public Class StreamingTests
 
     Private Shared Function WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 15) As Boolean
         Dim Limit As Date = Now.AddSeconds(Seconds)
-        Do Until Condition()
+        Do
+            Try
+                If Condition() Then Return True
+            Catch ex As SocketException
+                ' a server that is starting again refuses for a moment
+            End Try
             If Now > Limit Then Return False
             Thread.Sleep(100)
         Loop
-        Return True
     End Function
 
     Private Function LogHas(Grid As DataGridView, Text As String) As Boolean

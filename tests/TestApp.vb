@@ -58,6 +58,9 @@ Public Module TestApp
         Main.Type_2_SB = New SolidBrush(Color.White)
         If Not HandlerAdded Then
             AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
+            ' One test host runs the program many times over; threads a closed program left
+            ' waiting must not hold up the next one's pool work.
+            ThreadPool.SetMinThreads(64, 64)
             HandlerAdded = True
         End If
         Dim Form As New FrmMain

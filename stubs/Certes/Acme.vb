@@ -20,6 +20,12 @@ Namespace Certes.Acme
 
         Public Shared ReadOnly LetsEncryptV2 As Uri = New Uri(If(ConfigurationManager.AppSettings("CertesAcmeDirectory"), "https://acme-v02.api.letsencrypt.org/directory"))
 
+        ''' <summary>
+        ''' The CertesAcmeCA setting, read with the address: once a web service client is built, Mono
+        ''' may no longer read the program's .config file.
+        ''' </summary>
+        Friend Shared ReadOnly AcmeCA As String = ConfigurationManager.AppSettings("CertesAcmeCA")
+
     End Class
 
     Public Interface IAccountContext

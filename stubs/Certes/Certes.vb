@@ -261,7 +261,7 @@ Namespace Certes
         ''' </summary>
         Private Shared Function CheckServerCertificate(sender As Object, Certificate As X509Certificate, Chain As X509Chain, Errors As SslPolicyErrors) As Boolean
             If Errors = SslPolicyErrors.None Then Return True
-            Dim CaFile = ConfigurationManager.AppSettings("CertesAcmeCA")
+            Dim CaFile = WellKnownServers.AcmeCA
             If CaFile Is Nothing OrElse (Errors And SslPolicyErrors.RemoteCertificateNameMismatch) <> 0 Then Return False
             Try
                 Dim Parser As New Org.BouncyCastle.X509.X509CertificateParser
