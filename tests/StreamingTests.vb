@@ -580,7 +580,7 @@ Public Class StreamingTests
         Listener.Join()
 
         Assert.True(WaitFor(Function() Ui(Function() Form.DataGridView10.Rows.Count) = 0))
-        Assert.Equal("0", Ui(Function() Form.Label39.Text))
+        Assert.True(WaitFor(Function() Ui(Function() Form.Label39.Text) = "0"))
         Assert.Equal("1", Ui(Function() Form.Label41.Text))
         Assert.True(WaitFor(Function() CULng(Ui(Function() Form.Label83.Text).Replace(",", String.Empty)) > 1000UL))
         Assert.True(Main.BytesRXWS > 0UL)
