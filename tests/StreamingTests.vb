@@ -576,7 +576,7 @@ Public Class StreamingTests
         Assert.True(WaitFor(Function() Ui(Function() Form.DataGridView10.Rows.Count) = 1))
         Assert.Equal("StreamingTests", Ui(Function() CStr(Form.DataGridView10.Rows(0).Cells(3).Value)))
         Assert.Equal("127.0.0.1", Ui(Function() CStr(Form.DataGridView10.Rows(0).Cells(1).Value)))
-        Assert.Equal("1", Ui(Function() Form.Label39.Text))
+        Assert.True(WaitFor(Function() Ui(Function() Form.Label39.Text) = "1"))
         Listener.Join()
 
         Assert.True(WaitFor(Function() Ui(Function() Form.DataGridView10.Rows.Count) = 0))
