@@ -431,7 +431,7 @@ Public Class StreamingTests
     Public Sub SourceClientDisconnectTakesTheMountDown()
         SetSourceClient(1, "/bye")
         ConnectSourceClient()
-        Assert.NotEqual(String.Empty, IcecastMount("/bye"))
+        Assert.True(WaitFor(Function() IcecastMount("/bye") <> String.Empty))
 
         CallForm("Button2_Click", Nothing, Nothing)
 
@@ -507,7 +507,7 @@ Public Class StreamingTests
 
             ' the form waits 10 seconds before it connects again
             Assert.True(WaitFor(Function() IcecastMount("/again", 8100) <> String.Empty, 30))
-            Assert.Equal("Disconnect", Ui(Function() Form.Button2.Text))
+            Assert.True(WaitFor(Function() Ui(Function() Form.Button2.Text) = "Disconnect"))
         Finally
             Ui(Sub() Form.CheckBox1.Checked = False)
             CallForm("SourceClientDisconnect")
