@@ -89,10 +89,23 @@ Public Class StreamingFixture
 
     Public Shared Sub StopIcecast(PidFile As String)
         If PidFile = String.Empty OrElse Not File.Exists(PidFile) Then Exit Sub
-        Dim Server As Process = Process.GetProcessById(CInt(File.ReadAllText(PidFile).Trim))
-        Server.Kill()
-        Server.WaitForExit()
+        Dim Pid As String = File.ReadAllText(PidFile).Trim
+        File.Delete(PidFile)
+        Process.Start("kill", "-9 " & Pid).WaitForExit()
+        ' the server is not our child: wait until it is gone (or only a zombie) and its port is free
+        Dim Limit As Date = Now.AddSeconds(10)
+        Do While Running(Pid) AndAlso Now < Limit
+            Thread.Sleep(100)
+        Loop
     End Sub
+
+    Private Shared Function Running(Pid As String) As Boolean
+        Try
+            Return Not File.ReadAllText("/proc/" & Pid & "/stat").Contains(") Z ")
+        Catch ex As IOException
+            Return False
+        End Try
+    End Function
 
 End Class
 
