@@ -152,7 +152,6 @@ Friend Module Main
     Public BroadcastLockoutListWS As New List(Of String)
     Public BroadcastLockoutFlagSC As Boolean
     Public BroadcastLockoutFlagWS As Boolean
-    Public BroadcastLockout As Boolean
 #End Region
 
 #Region "Network scanner"
@@ -190,8 +189,6 @@ Friend Module Main
     Public MetaDataWebPageWS As String = String.Empty
     Public MetaDataBytesSC As Byte()
     Public MetaDataBytesWS As Byte()
-    Public MetaDataAudioSC As Byte()
-    Public MetaData1 As String = String.Empty
 #End Region
 
 #Region "Audio"
