@@ -289,7 +289,7 @@ Public Class WebServer : Implements IDisposable
             ServeFolders(cUserConnection, Request)
 
         Else
-            SendResponse(cUserConnection, "404 Not Found", "text/html", ErrorPage("File Not Found", "The file <font color='red'>" & HttpUtility.HtmlEncode(Request.FileName) & "</font> you are looking for might have been removed, had its name changed, or is temporarily unavailable."))
+            SendNotFound(cUserConnection, Request)
         End If
 
     End Sub
@@ -419,7 +419,7 @@ Public Class WebServer : Implements IDisposable
                     Dim ListenerBlock As Byte() = Block
                     If Listener.IcyMetaData Then
                         If ArraysEqual(Listener.LastMetaData, MetaData) = True OrElse MetaData Is Nothing Then
-                            ListenerBlock = CombineBytes(Block, New Byte() {0})
+                            ListenerBlock = CombineBytes(Block, CByte(0))
                         Else
                             Listener.LastMetaData = MetaData
                             ListenerBlock = CombineBytes(Block, MetaData)
@@ -449,7 +449,7 @@ Public Class WebServer : Implements IDisposable
         If Request.FileName.Length > FOLDERURL.Length Then RelativeName = Request.FileName.Substring(FOLDERURL.Length)
 
         If RelativeName.Contains("..") Then
-            SendResponse(cUserConnection, "404 Not Found", "text/html", ErrorPage("File Not Found", "The file <font color='red'>" & HttpUtility.HtmlEncode(Request.FileName) & "</font> you are looking for might have been removed, had its name changed, or is temporarily unavailable."))
+            SendNotFound(cUserConnection, Request)
             Exit Sub
         End If
 
@@ -486,12 +486,7 @@ Public Class WebServer : Implements IDisposable
         ElseIf File.Exists(LocalName) Then
 
             Using fs As New FileStream(LocalName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                Dim Header As String = "HTTP/1.1 200 OK" & vbCrLf &
-                                       "Server: " & ProgramName & " " & VersionNumber & vbCrLf &
-                                       "Content-Type: " & MimeMapping.GetMimeMapping(LocalName) & vbCrLf &
-                                       "Content-Length: " & fs.Length & vbCrLf &
-                                       "Connection: close" & vbCrLf & vbCrLf
-                If Not SendCounted(cUserConnection, Encoding.ASCII.GetBytes(Header)) Then Exit Sub
+                If Not SendCounted(cUserConnection, ResponseHeader("200 OK", MimeMapping.GetMimeMapping(LocalName), fs.Length)) Then Exit Sub
                 Dim ReadBuffer(65535) As Byte
                 Do
                     Dim k As Integer = fs.Read(ReadBuffer, 0, ReadBuffer.Length)
@@ -503,7 +498,7 @@ Public Class WebServer : Implements IDisposable
             End Using
 
         Else
-            SendResponse(cUserConnection, "404 Not Found", "text/html", ErrorPage("File Not Found", "The file <font color='red'>" & HttpUtility.HtmlEncode(Request.FileName) & "</font> you are looking for might have been removed, had its name changed, or is temporarily unavailable."))
+            SendNotFound(cUserConnection, Request)
         End If
 
     End Sub
@@ -561,15 +556,27 @@ Public Class WebServer : Implements IDisposable
     Private Sub SendResponse(ByVal cUserConnection As WebServer_UserConnection, ByVal Status As String, ByVal MimeType As String,
                              ByVal Body As String, Optional ByVal ExtraHeaders As String = "")
         Dim BodyBytes As Byte() = Encoding.UTF8.GetBytes(Body)
+        If SendCounted(cUserConnection, ResponseHeader(Status, MimeType, BodyBytes.Length, ExtraHeaders)) Then SendCounted(cUserConnection, BodyBytes)
+    End Sub
+
+    ''' <summary>
+    ''' Status line and headers of an answer whose body is Length octets (ExtraHeaders end in CRLF).
+    ''' </summary>
+    Private Function ResponseHeader(ByVal Status As String, ByVal MimeType As String, ByVal Length As Long,
+                                    Optional ByVal ExtraHeaders As String = "") As Byte()
         Dim sb As New StringBuilder
         sb.Append("HTTP/1.1 " & Status & vbCrLf)
         sb.Append("Server: " & ProgramName & " " & VersionNumber & vbCrLf)
         sb.Append("Content-Type: " & MimeType & vbCrLf)
-        sb.Append("Content-Length: " & BodyBytes.Length & vbCrLf)
+        sb.Append("Content-Length: " & Length & vbCrLf)
         sb.Append(ExtraHeaders)
         sb.Append("Connection: close" & vbCrLf)
         sb.Append(vbCrLf)
-        If SendCounted(cUserConnection, Encoding.ASCII.GetBytes(sb.ToString)) Then SendCounted(cUserConnection, BodyBytes)
+        Return Encoding.ASCII.GetBytes(sb.ToString)
+    End Function
+
+    Private Sub SendNotFound(ByVal cUserConnection As WebServer_UserConnection, ByVal Request As HTTPRequestHeaders)
+        SendResponse(cUserConnection, "404 Not Found", "text/html", ErrorPage("File Not Found", "The file <font color='red'>" & HttpUtility.HtmlEncode(Request.FileName) & "</font> you are looking for might have been removed, had its name changed, or is temporarily unavailable."))
     End Sub
 
     Private Function SendCounted(ByVal cUserConnection As WebServer_UserConnection, ByVal Bytes As Byte()) As Boolean
