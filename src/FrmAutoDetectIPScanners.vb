@@ -119,8 +119,7 @@ Public Class FrmAutoDetectIPScanners
         ' broadcast addresses, at the scanner port RF_SCANNER_UDP_PORT when that is set; unset, the
         ' broadcasts below go out as they are.
         Dim DetectAddress As String = Environment.GetEnvironmentVariable("RF_SCANNER_DETECT_ADDRESS")
-        Dim DetectPort As Integer = PORT
-        If Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT")) Then DetectPort = CInt(Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT"))
+        Dim DetectPort As Integer = MySerialPort.ScannerUDPPort()
         Dim sendbytes As Byte() = System.Text.Encoding.ASCII.GetBytes("SUS,UNIDEN,SCANNER" + Chr(13))
         Dim anyIP As New IPEndPoint(IPAddress.Any, PORT)
         Dim Client As UdpClient

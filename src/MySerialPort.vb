@@ -110,6 +110,16 @@ Public Class MySerialPort
 #Region " Open / Close "
 
     ''' <summary>
+    ''' The scanner's UDP port: RF_SCANNER_UDP_PORT when set (this machine's stand-in), else
+    ''' Uniden's.
+    ''' </summary>
+    Public Shared Function ScannerUDPPort() As Integer
+        Dim EnvPort As String = Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT")
+        If EnvPort IsNot Nothing AndAlso IsNumericStr(EnvPort) Then Return CInt(EnvPort)
+        Return DefaultScannerUDPPort
+    End Function
+
+    ''' <summary>
     ''' Opens the serial port, or in URL mode binds a local UDP port, aims it at the scanner and
     ''' starts the receive thread. Throws like SerialPort.Open when it cannot, so the caller's
     ''' message names the port or the UDP address.
@@ -122,10 +132,7 @@ Public Class MySerialPort
 
         If _UdpOpen Then Throw New InvalidOperationException("The port is already open.")
 
-        ' The scanner's UDP port: the one set for this machine's stand-in, or Uniden's.
-        Dim ScannerPort As Integer = DefaultScannerUDPPort
-        Dim EnvPort As String = Environment.GetEnvironmentVariable("RF_SCANNER_UDP_PORT")
-        If EnvPort IsNot Nothing AndAlso IsNumericStr(EnvPort) Then ScannerPort = CInt(EnvPort)
+        Dim ScannerPort As Integer = ScannerUDPPort()
         URLDataUDPScannerPort = ScannerPort.ToString
 
         If URLDataList.Count = 0 OrElse URLDataList(0).Trim = String.Empty Then
