@@ -808,11 +808,14 @@ Partial Public Class FrmMain
 
     End Sub
 
+    Private ReadOnly UIThread As Threading.Thread = Threading.Thread.CurrentThread
+
     ''' <summary>
-    ''' Runs on whatever thread raises one of these components' events. Codes under 100 use Invoke,
-    ''' which waits for UpdateGUI1 on the UI thread and returns its result. Codes of 100 or more use
-    ''' BeginInvoke, which returns at once without the UI result. On the UI thread the call goes
-    ''' straight to UpdateGUI1.
+    ''' Runs on whatever thread raises one of these components' events. Codes under 100 wait for
+    ''' UpdateGUI1 on the UI thread and return its result. Codes of 100 or more use BeginInvoke,
+    ''' which returns at once without the UI result. On the UI thread the call goes straight to
+    ''' UpdateGUI1. The thread is compared with the one that made the form, because Mono's
+    ''' InvokeRequired (and so Invoke) treats every thread as the UI thread until Load has ended.
     ''' </summary>
     Public Function UpdateGUI(ByVal Code As Integer, ByVal Data As Object) As Object Handles SourceClient1.UpdateGUI, WebServer1.UpdateGUI, WaveInSC.UpdateGUI, WaveInWS.UpdateGUI, PlaybackProcesser1.UpdateGUI, URLAudioClient1.UpdateGUI
 
@@ -820,9 +823,9 @@ Partial Public Class FrmMain
         If ProgramClosing Then Return Nothing
 
         Try
-            If Me.InvokeRequired Then
+            If Threading.Thread.CurrentThread IsNot UIThread Then
                 If Code < 100 Then
-                    Return Me.Invoke(New UpdateUIDelegate(AddressOf UpdateGUI1), New Object() {Code, Data})
+                    Return Me.EndInvoke(Me.BeginInvoke(New UpdateUIDelegate(AddressOf UpdateGUI1), New Object() {Code, Data}))
                 Else
                     Return Me.BeginInvoke(New UpdateUIDelegate(AddressOf UpdateGUI1), New Object() {Code, Data})
                 End If

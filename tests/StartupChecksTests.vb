@@ -29,23 +29,6 @@ Public Class StartupChecksTests
     End Function
 
     ''' <summary>
-    ''' Runs Action on the first open form of type T once Ready holds for it, from a timer that
-    ''' ticks inside the modal loops and DoEvents calls the program runs.
-    ''' </summary>
-    Private Shared Function WhenOpen(Of T As Form)(ByVal Ready As Func(Of T, Boolean), ByVal Action As Action(Of T)) As System.Windows.Forms.Timer
-        Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler Tmr.Tick, Sub()
-                                 Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault
-                                 If F IsNot Nothing AndAlso F.Visible AndAlso Ready(F) Then
-                                     Tmr.Stop()
-                                     Action(F)
-                                 End If
-                             End Sub
-        Tmr.Start()
-        Return Tmr
-    End Function
-
-    ''' <summary>
     ''' Button22 opens the version window, which asks the hidden version address; that address does
     ''' not answer, so the window says the check failed.
     ''' </summary>
@@ -124,6 +107,31 @@ Public Class StartupChecksTests
         Finally
             Tmr.Dispose()
             If Form IsNot Nothing Then StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Auto connect at start with the server down: the failure is logged while the window loads,
+    ''' and auto reconnect connects by itself once the server is up.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedAutoConnectAtStartIsLoggedAndRetried()
+        Dim Form As FrmMain = StartProgram(DataWithSettings(
+            "[START UP SOURCE CLIENT AUTO CONNECT]=True",
+            "[SOURCE CLIENT AUTOSTART]=True",
+            "[SOURCE CLIENT SERVER TYPE]=Icecast2",
+            "[SOURCE CLIENT SERVER NAME]=127.0.0.1",
+            "[SOURCE CLIENT SERVER PORT]=8100",
+            "[SOURCE CLIENT SERVER MOUNT]=/start",
+            "[SOURCE CLIENT SERVER PASSWORD]=hackme"))
+        Dim PidFile As String = String.Empty
+        Try
+            Assert.True(WaitFor(Function() Form.DataGridView5.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = "Source Client Unable To Connect To A Icecast2 Server")))
+            PidFile = StreamingFixture.StartIcecast(8100, "/tmp/icecast2-test-start")
+            Assert.True(WaitFor(Function() Form.Button2.Text = "Disconnect", 20))
+        Finally
+            StopProgram(Form)
+            StreamingFixture.StopIcecast(PidFile)
         End Try
     End Sub
 

@@ -76,6 +76,23 @@ Public Module TestApp
         Form.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Runs Action on the first open form of type T once Ready holds for it, from a timer that
+    ''' ticks inside the modal loops and DoEvents calls the program runs.
+    ''' </summary>
+    Public Function WhenOpen(Of T As Form)(ByVal Ready As Func(Of T, Boolean), ByVal Action As Action(Of T)) As System.Windows.Forms.Timer
+        Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Tmr.Tick, Sub()
+                                 Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                 If F IsNot Nothing AndAlso F.Visible AndAlso Ready(F) Then
+                                     Tmr.Stop()
+                                     Action(F)
+                                 End If
+                             End Sub
+        Tmr.Start()
+        Return Tmr
+    End Function
+
     ''' <summary>Lets the form's events run until Condition holds or Seconds pass.</summary>
     Public Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Double = 10) As Boolean
         Dim Until As Date = Now.AddSeconds(Seconds)
