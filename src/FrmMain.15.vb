@@ -128,7 +128,7 @@ Partial Public Class FrmMain
                             Message(Me, "Unable To Open Comm. Port " & vbCr & vbCr &
                                  "Check If Other Software Is Using Port " & ComboBox12.Text, False)
                         Else
-                            Message(Me, "Unable To Connect To UDP Port " & URLDataList(0) & ":" & URLDataUDPScannerPort, False)
+                            Message(Me, "Unable To Connect To UDP Port " & URLDataList.FirstOrDefault & ":" & URLDataUDPScannerPort, False)
                         End If
                     End If
                 End Try

@@ -68,7 +68,7 @@ Partial Public Class FrmMain
                     URLAudioClient1 = Nothing
                 End If
                 If WaveInIDSC = "URL" OrElse WaveInIDWS = "URL" Then
-                    If CBool(Data) = True Then URLAudioClient1 = New URLAudioClient(URLAudioList(0))
+                    If CBool(Data) = True Then URLAudioClient1 = New URLAudioClient(URLAudioList.FirstOrDefault)
                 End If
 
             Case 39 'Web server stop
@@ -406,7 +406,7 @@ Partial Public Class FrmMain
             ' ID -2 selects the internet URL source. It is opened as mono at 8000 Hz and reads
             ' from URLAudioBytes, and the configured sample rate goes in a later argument.
             If WaveInDeviceID = -2 Then 'URL Audio input from Internet
-                If URLAudioClient1 Is Nothing Then URLAudioClient1 = New URLAudioClient(URLAudioList(0))
+                If URLAudioClient1 Is Nothing Then URLAudioClient1 = New URLAudioClient(URLAudioList.FirstOrDefault)
                 WaveInSC = New WaveIn(1, WaveInDeviceID, "Mono", 8000, mp3BitRateSC, SampleRateSC, 0, URLAudioBytes, Err_)
             Else
                 ' The second-to-last argument is 0.2 times the sample rate. At 44100 Hz that is
@@ -510,7 +510,7 @@ Partial Public Class FrmMain
 
             Dim Err_ As String = String.Empty
             If WaveInDeviceID = -2 Then 'URL Audio input from Internet
-                If URLAudioClient1 Is Nothing Then URLAudioClient1 = New URLAudioClient(URLAudioList(0))
+                If URLAudioClient1 Is Nothing Then URLAudioClient1 = New URLAudioClient(URLAudioList.FirstOrDefault)
                 WaveInWS = New WaveIn(2, WaveInDeviceID, "Mono", 8000, mp3BitRateWS, SampleRateWS, 0, URLAudioBytes, Err_)
             Else
                 ' At a 48000 Hz sample rate, the second-to-last argument is CInt(9600.0) = 9600.

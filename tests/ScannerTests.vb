@@ -363,6 +363,51 @@ Public Class ScannerTests
     End Sub
 
     ''' <summary>
+    ''' Port "URL" and input "URL" chosen before any address is set end as a failed connection (the
+    ''' port's message, no audio) and the program goes on; the addresses entered next connect.
+    ''' </summary>
+    <Fact>
+    Public Sub EmptyNetworkAddressesFailAndTheNextAddressesConnect()
+        Dim UdpPort As Integer = FreePort()
+        Dim RtspPort As Integer = FreePort()
+        Environment.SetEnvironmentVariable("RF_SCANNER_UDP_PORT", UdpPort.ToString)
+        Dim Shown As String = Nothing
+        Using Scanner As New StandIn("SDS200", {FireDispatch}, 0, "--udp 127.0.0.1:" & UdpPort & " --rtsp 127.0.0.1:" & RtspPort)
+            Dim Form As FrmMain = StartWith("[SCANNER TYPE]=SDS200", "[METADATA SOURCE]=1")
+            Dim Tmr = WhenOpen(Of MyMessageBoxForm)(Function(F) True, Sub(F)
+                                                                         Shown = F.RichTextBox1.Text
+                                                                         F.DialogResult = DialogResult.OK
+                                                                     End Sub)
+            Try
+                Dim Ports As ComboBox = Find(Of ComboBox)(Form, "ComboBox12")
+                GetComPorts(Ports)
+                Choose(Ports, "URL")
+                Assert.Equal("Unable To Connect To UDP Port :" & UdpPort, Shown)
+                Choose(Find(Of ComboBox)(Form, "ComboBox3"), "URL")
+                Assert.NotNull(Form.WaveInSC)
+                Assert.False(Main.URLAudioTCPConnected)
+
+                Dim DataSetup As New FrmURLDataSetup
+                DataSetup.Show(Form)
+                DataSetup.ComboBox1.Text = "127.0.0.1"
+                DataSetup.Button1.PerformClick()
+                DataSetup.Close()
+                Dim AudioSetup As New FrmURLAudioSetup
+                AudioSetup.Show(Form)
+                AudioSetup.ComboBox1.Text = "127.0.0.1:" & RtspPort
+                AudioSetup.Button1.PerformClick()
+                AudioSetup.Close()
+                Assert.True(ShowsChannel("Fire Dispatch"), Main.ScannerData1.ChannelName)
+                Assert.True(WaitFor(Function() Main.URLAudioUDPConnected AndAlso Form.WaveInSC IsNot Nothing, 15))
+            Finally
+                Tmr.Dispose()
+                StopProgram(Form)
+                Environment.SetEnvironmentVariable("RF_SCANNER_UDP_PORT", Nothing)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' When the scanner's audio stops, the loss is written to the Ethernet audio log, and after 30
     ''' seconds the restart-scanner window shows when it began.
     ''' </summary>
