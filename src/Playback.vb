@@ -62,6 +62,8 @@ Public Class Wave
     End Structure
 End Class
 
+' The older copy of the class in WaveOut.vb, which builds; this one stays out of the build.
+#If False Then
 ''' <summary>
 ''' Plays 16-bit stereo PCM through a ring of prepared headers, writing one header per WaveOutPlay
 ''' call.
@@ -177,13 +179,15 @@ Public Class WaveOut
     End Sub
 #End Region
 End Class
+#End If
 
 ''' <summary>
 ''' Applies speaker gains, builds the stereo play buffer and a mono copy, keeps peak history for
-''' averaged meters, and raises UpdateGUI. Codes: 99 open error text, 120 and 125 level arrays, 131
-''' on dispose.
+''' averaged meters, and raises UpdateGUI. Codes: 99 open error text, 120 level array, 123 listener
+''' meter array (left and right bar values as dB + 90, the form's meter scale, then left and right
+''' indicator levels in dB), 124 on dispose.
 ''' </summary>
-Public Class PlaybackProcessing
+Public Class PlaybackProcesser
     Implements IDisposable
     Private WaveOut1 As WaveOut
     Private _ChannelMode As String
@@ -195,15 +199,42 @@ Public Class PlaybackProcessing
     Public Sub New(ByVal ChannelMode As String, ByVal SamplesPerSec As Integer)
         _ChannelMode = ChannelMode
         _SamplesPerSec = SamplesPerSec
-        StartWaveOut()
     End Sub
 
     Public Delegate Sub UpdateGUIEventHandler(ByVal Code As Integer, ByVal Data As Object)
     Public Event UpdateGUI As UpdateGUIEventHandler
 
+    Private _LastMeterData As Integer()
+
+    ''' <summary>
+    ''' Sends the last listener meter levels again, for a tab that has just been shown.
+    ''' </summary>
+    Public Sub ForceUpdateGUI()
+        If _LastMeterData IsNot Nothing Then
+            RaiseEvent UpdateGUI(123, _LastMeterData)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Raises the listener meters (code 123). The bars take dB + 90.
+    ''' </summary>
+    Private Sub SendMeters(ByVal LeftDB As Integer, ByVal RightDB As Integer, ByVal LeftIndicatorDB As Integer, ByVal RightIndicatorDB As Integer)
+        _LastMeterData = New Integer() {LeftDB + 90, RightDB + 90, LeftIndicatorDB, RightIndicatorDB}
+        RaiseEvent UpdateGUI(123, _LastMeterData)
+    End Sub
+
+    Private _WaveOutStarted As Boolean
+
     Public Sub AudioIn(ByVal BufferMonoStereo() As Short)
         Dim LeftDBPeak As Integer
         Dim RightDBPeak As Integer
+
+        ' The device opens with the first block, not in New: an event raised in New reaches no
+        ' handler yet, and the open error must reach the form.
+        If Not _WaveOutStarted Then
+            _WaveOutStarted = True
+            StartWaveOut()
+        End If
 
         ' Option Compare Text makes this test ignore case. Any other value is handled as mono.
         If _ChannelMode = "Stereo" Then
@@ -391,7 +422,7 @@ Public Class PlaybackProcessing
                 Main.CaptureTestToneOn = False AndAlso Main.PlaybackTestToneOn = False) Then
                 ' Array order is left meter, right meter, left indicator, right indicator.
                 RaiseEvent UpdateGUI(120, New Integer() {LeftDBPeakAverage, RightDBPeakAverage, LeftDBIndicatorAverage, RightDBIndicatorAverage}) 'Speed up audio spectrum meters
-                RaiseEvent UpdateGUI(125, New Integer() {LeftDBPeakAverage, RightDBPeakAverage, LeftDBIndicatorAverage, RightDBIndicatorAverage}) 'Speed up audio  speedometer meters
+                SendMeters(LeftDBPeakAverage, RightDBPeakAverage, LeftDBIndicatorAverage, RightDBIndicatorAverage)
             End If
 
             ' The Previous* names are crossed, but each is compared against the same value it
@@ -553,8 +584,7 @@ Public Class PlaybackProcessing
             End If
             If Not (PreviousLeftDBPeakAverage = LeftDBPeakAverage AndAlso PreviousRightDBPeakAverage = RightDBPeakAverage AndAlso _
                 Main.CaptureTestToneOn = False AndAlso Main.PlaybackTestToneOn = False) Then
-                RaiseEvent UpdateGUI(125, New Integer() {LeftDBPeakAverage, RightDBPeakAverage, _
-                    LeftDBIndicatorAverage, RightDBIndicatorAverage}) 'Speed up audio  speedometer meters
+                SendMeters(LeftDBPeakAverage, RightDBPeakAverage, LeftDBIndicatorAverage, RightDBIndicatorAverage)
             End If
 
             PreviousLeftDBPeakAverage = LeftDBPeakAverage
@@ -608,8 +638,8 @@ Public Class PlaybackProcessing
         If Not Me.disposedValue Then
             On Error Resume Next
             Me.disposedValue = True
-            ' The GUI is told before the device is released.
-            RaiseEvent UpdateGUI(131, Nothing)
+            ' The GUI clears the listener meters before the device is released.
+            RaiseEvent UpdateGUI(124, Nothing)
             If Not WaveOut1 Is Nothing Then
                 WaveOut1.Dispose()
                 WaveOut1 = Nothing

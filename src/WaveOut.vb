@@ -33,6 +33,14 @@ Public Class WaveOut
         InitWaveOut()
     End Sub
 
+    ''' <summary>
+    ''' Opens as the constructor above does; ErrorRet is True when the device did not open.
+    ''' </summary>
+    Public Sub New(ByVal DeviceID As Integer, ByVal SamplesPerSec As Integer, ByVal Buffers As Integer, ByRef ErrorRet As Boolean)
+        Me.New(DeviceID, SamplesPerSec, Buffers, 0)
+        ErrorRet = Not _WaveOutRunning
+    End Sub
+
     Sub WaveOutPlay(ByVal Buffer As Short())
         If _WaveOutRunning = False Then Exit Sub
         If _WaveHeader Is Nothing Then Exit Sub

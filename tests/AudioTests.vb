@@ -219,6 +219,30 @@ Public Class AudioTests
     End Sub
 
     ''' <summary>
+    ''' With no playback device, the playback test tone reports that the device did not open.
+    ''' </summary>
+    <Fact>
+    Public Sub PlaybackDeviceThatDoesNotOpenIsReported()
+        Environment.SetEnvironmentVariable("WINMM_STUB_OUT_NDEVS", "0")
+        Dim Shown As String = Nothing
+        Dim Form As FrmMain = StartWithInput(String.Empty)
+        Dim Tmr = WhenOpen(Of MyMessageBoxForm)(Function(F) True, Sub(F)
+                                                                     Shown = F.RichTextBox1.Text
+                                                                     F.DialogResult = DialogResult.OK
+                                                                 End Sub)
+        Try
+            Form.CheckBox18.Checked = True
+            Assert.True(WaitFor(Function() Shown IsNot Nothing, 10))
+            Assert.Equal("Audio Device Playback Open Error.", Shown)
+        Finally
+            Environment.SetEnvironmentVariable("WINMM_STUB_OUT_NDEVS", Nothing)
+            Tmr.Dispose()
+            Form.CheckBox18.Checked = False
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Choosing the device starts each service's capture and its meters follow the input; choosing
     ''' "None" stops it.
     ''' </summary>

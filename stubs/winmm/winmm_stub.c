@@ -11,7 +11,8 @@
  * WHDR_DONE, then the CALLBACK_EVENT event is set or the CALLBACK_FUNCTION proc is called.
  * Playback: one device ("Stub Speakers"). Each waveOutWrite appends its bytes (raw PCM in the
  * opened format) to the file named by WINMM_STUB_OUT; a buffer stays queued for its play time.
- * WINMM_STUB_NDEVS / WINMM_STUB_NAME set the capture device count and name.
+ * WINMM_STUB_NDEVS / WINMM_STUB_NAME set the capture device count and name, WINMM_STUB_OUT_NDEVS
+ * the playback device count (1; with 0, opening playback fails as with no sound card).
  *
  * Record layouts follow the program's declarations (x64): WAVEFORMATEX 16 bytes without cbSize,
  * WAVEHDR 48 bytes, WAVEINCAPSA 48 bytes; DWORD/UINT are 32-bit.
@@ -561,7 +562,7 @@ static void out_settle(WAVEOUT *o, WAVEHDR *hdr)
         hdr->dwFlags = (hdr->dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
 }
 
-uint32_t waveOutGetNumDevs(void) { return 1; }
+uint32_t waveOutGetNumDevs(void) { return (uint32_t)env_int("WINMM_STUB_OUT_NDEVS", 1); }
 
 uint32_t waveOutGetDevCapsA(uint32_t id, WAVEOUTCAPSA *caps, uint32_t size)
 {
@@ -580,6 +581,7 @@ uint32_t waveOutOpen(void **ph, uint32_t id, const WAVEFORMAT16 *fmt, uintptr_t 
 {
     (void)callback; (void)inst;
     if (id != 0xFFFFFFFFu && id >= 1) return MMSYSERR_BADDEVICEID;
+    if (waveOutGetNumDevs() == 0) return MMSYSERR_BADDEVICEID;
     if (!format_ok(fmt)) return WAVERR_BADFORMAT;
     if (flags & WAVE_FORMAT_QUERY) return MMSYSERR_NOERROR;
     if (!ph) return MMSYSERR_INVALPARAM;
