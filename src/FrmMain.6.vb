@@ -833,7 +833,7 @@ Partial Public Class FrmMain
                 Return UpdateGUI1(Code, Data)
             End If
         Catch ex As Exception
-            'Sometimes the main form disposes before this.InvokeRequired returns.
+            'Sometimes the main form disposes before the call returns.
         End Try
         ' Reached when the form was disposed during the call. The caller gets Nothing, just as
         ' while closing.
