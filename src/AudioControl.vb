@@ -162,6 +162,9 @@ Public Class AudioControl
 
                 If _Channels = "Stereo" Then
 
+                    e.Graphics.DrawLine(b, 312, 20, 359, 20)
+                    e.Graphics.DrawLine(b, 312, 87, 359, 87)
+
                     e.Graphics.DrawLine(Type_1_Pen, 311, 20, 311, 0)
                     e.Graphics.DrawLine(Type_1_Pen, 311, 0, 452, 0)
                     e.Graphics.DrawLine(Type_1_Pen, 452, 0, 452, 20)
@@ -171,6 +174,7 @@ Public Class AudioControl
                     e.Graphics.DrawLine(Type_1_Pen, 452, 107, 452, 87)
 
                 Else
+                    e.Graphics.DrawLine(b, 312, 55, 343, 55)
                     e.Graphics.DrawLine(Type_1_Pen, 311, 55, 311, 107)
                     e.Graphics.DrawLine(Type_1_Pen, 311, 107, 452, 107)
                     e.Graphics.DrawLine(Type_1_Pen, 452, 107, 452, 55)
