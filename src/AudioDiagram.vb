@@ -13,6 +13,7 @@ Public Class AudioDiagram
     Private Sub AudioDiagram_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim DrawPen As New Pen(Color.Black)
         Dim DrawBrush As New SolidBrush(Color.Black)
+        Dim BackPen As New Pen(Me.BackColor)
         With e.Graphics
             .SmoothingMode = SmoothingMode.AntiAlias
             ' Type 0 draws the input-only path and Type 1 adds the internet link and speakers; any
@@ -92,16 +93,16 @@ Public Class AudioDiagram
                         ' This must follow the link lines: it paints over the segment next to the
                         ' ellipse in the back colour, then routes the signal around the ellipse at
                         ' y=0 and y=107.
-                        .DrawLine(New Pen(Me.BackColor), 310, 20, 359, 20)
+                        .DrawLine(BackPen, 310, 20, 359, 20)
                         .DrawLine(DrawPen, 311, 20, 311, 0)
                         .DrawLine(DrawPen, 311, 0, 452, 0)
                         .DrawLine(DrawPen, 452, 0, 452, 20)
-                        .DrawLine(New Pen(Me.BackColor), 310, 87, 359, 87)
+                        .DrawLine(BackPen, 310, 87, 359, 87)
                         .DrawLine(DrawPen, 311, 87, 311, 107)
                         .DrawLine(DrawPen, 311, 107, 452, 107)
                         .DrawLine(DrawPen, 452, 107, 452, 87)
                     Else
-                        .DrawLine(New Pen(Me.BackColor), 310, 55, 344, 55)
+                        .DrawLine(BackPen, 310, 55, 344, 55)
                         .DrawLine(DrawPen, 311, 55, 311, 107)
                         .DrawLine(DrawPen, 311, 107, 452, 107)
                         .DrawLine(DrawPen, 452, 107, 452, 55)
@@ -111,6 +112,7 @@ Public Class AudioDiagram
         End With
         DrawPen.Dispose()
         DrawBrush.Dispose()
+        BackPen.Dispose()
     End Sub
 
     ''' <summary>
