@@ -26,7 +26,7 @@ Public Class AudioMeterHort
         _ColorBlend.Colors = New Color() {Color.Lime, Color.Yellow, Color.Red}
         _ColorBlend.Positions = New Single() {0.0F, 0.8F, 1.0F}
         ' Gradient runs from lime at the left through yellow at 80% to red at the right edge of
-        ' the width at Load.
+        ' the current width.
         _MeterBrush = New LinearGradientBrush(New Point(0, 0), New Point(Width, 0), Color.Lime, Color.Red)
         _MeterBrush.InterpolationColors = _ColorBlend
     End Sub
@@ -39,6 +39,12 @@ Public Class AudioMeterHort
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
+        If _MeterBrush IsNot Nothing AndAlso Width > 0 Then
+            _MeterBrush.Dispose()
+            _MeterBrush = New LinearGradientBrush(New Point(0, 0), New Point(Width, 0), Color.Lime, Color.Red)
+            _MeterBrush.InterpolationColors = _ColorBlend
+        End If
         Invalidate()
     End Sub
 
