@@ -58,6 +58,13 @@ Public Class BaseForm
                               End If
 
                           End Sub
+
+        ' Drops this form's dark mode entry and subscription when the form is disposed; a dialog
+        ' that is closed and shown again keeps them.
+        AddHandler Disposed, Sub(sender As Object, e As EventArgs)
+                                   RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+                                   Main.DMOriginalColors.RemoveAll(Function(s As DMForms) s.DMTag = DMTag)
+                               End Sub
     End Sub
 
     Private Sub dmMain_DarkModeChangeEvent()
