@@ -70,6 +70,8 @@ Module Common_PS_RF
                 Return Data
             Catch ex2 As Exception
             End Try
+        Finally
+            WC.Dispose()
         End Try
         Return String.Empty
     End Function
@@ -89,13 +91,13 @@ Module Common_PS_RF
             ReturnData = WC.UploadString(URL, Data)
             Return ReturnData
         Catch ex As Exception
-            URL = URL.Replace("https", "http")
-
             Try
                 ReturnData = WC.UploadString(URL, Data)
                 Return ReturnData
             Catch ex2 As Exception
             End Try
+        Finally
+            WC.Dispose()
         End Try
 
         Return String.Empty
@@ -484,6 +486,7 @@ Module Common_PS_RF
 
             Dim l As Integer = InStr.LastIndexOf("%")
             Dim p As Integer = InStr.LastIndexOf("]")
+            If p < l Then p = InStr.Length
 
             If l > 0 Then InStr = InStr.Substring(0, l) & InStr.Substring(p)
         Catch ex As Exception
@@ -642,10 +645,14 @@ Module Common_PS_RF
                     FileName = Instance.MainModule.FileName
                 Catch ex As Exception
                     Try
-                        Dim mos As New ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " & Instance.Id)
-                        For Each mo As ManagementObject In mos.Get()
-                            FileName = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
-                        Next
+                        Using mos As New ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " & Instance.Id)
+                            Using moc As ManagementObjectCollection = mos.Get()
+                                For Each mo As ManagementObject In moc
+                                    FileName = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
+                                    mo.Dispose()
+                                Next
+                            End Using
+                        End Using
                     Catch ex2 As Exception
                     End Try
                 End Try
@@ -680,12 +687,16 @@ Module Common_PS_RF
                         FileName = Instance.MainModule.FileName
                     Catch ex As Exception
                         Try
-                            Dim mos As New ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " & Instance.Id)
-                            For Each mo As ManagementObject In mos.Get()
-                                If Not mo("ExecutablePath") Is Nothing Then
-                                    FileName = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
-                                End If
-                            Next
+                            Using mos As New ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " & Instance.Id)
+                                Using moc As ManagementObjectCollection = mos.Get()
+                                    For Each mo As ManagementObject In moc
+                                        If Not mo("ExecutablePath") Is Nothing Then
+                                            FileName = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
+                                        End If
+                                        mo.Dispose()
+                                    Next
+                                End Using
+                            End Using
                         Catch ex2 As Exception
                         End Try
                     End Try
@@ -714,6 +725,7 @@ Module Common_PS_RF
                         Using bmp As New Bitmap(Icon2.ToBitmap, 20, 20)
                             ProgramList.Add(New ProgramData(Icon.FromHandle(bmp.GetHicon), Name, WindowTitle, FileName, CStr(CInt(WinHandle))))
                         End Using
+                        Icon2.Dispose()
                     End If
                 End If
             Catch ex As Exception
@@ -846,11 +858,11 @@ Module Common_PS_RF
             End If
         End If
 
-        HTTPUploadString(PSS.a17("ppsus_oio/esirtnmgoncopww/sthh.esirtnmsus_oio/r.asr.w/:pt"), "data=" & InStr, System.Text.Encoding.UTF8)
+        HTTPUploadString(PSS.a17("ppsus_oio/esirtnmgoncopww/sthh.esirtnmsus_oio/r.asr.w/:pt"), "data=" & System.Net.WebUtility.UrlEncode(InStr), System.Text.Encoding.UTF8)
     End Sub
 
     Public Sub SendBugTest(InStr As String)
-        HTTPUploadString("https://www.bugreports.example/bug_test/bug_test.php", "data=" & InStr, System.Text.Encoding.UTF8)
+        HTTPUploadString("https://www.bugreports.example/bug_test/bug_test.php", "data=" & System.Net.WebUtility.UrlEncode(InStr), System.Text.Encoding.UTF8)
     End Sub
 
 End Module
