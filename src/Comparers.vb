@@ -91,14 +91,21 @@ Public Class DateListComparer
         Dim result As Integer
         Try
             ' Each entry is expected as "<text>, Installed On: <date>"; field 1, with that label
-            ' removed, is parsed by Convert.ToDateTime under the current culture.
+            ' removed, is parsed by Date.TryParse under the current culture.
             Dim s1() As String = x.Split(",")
 
             Dim s2() As String = y.Split(",")
 
-            ' If either entry lacks a second field or holds an unparsable date, the exception is
-            ' swallowed and result stays 0, so such entries compare as equal.
-            result = Date.Compare(Convert.ToDateTime(s1(1).Replace(" Installed On: ", String.Empty)), Convert.ToDateTime(s2(1).Replace(" Installed On: ", String.Empty)))
+            ' An entry that lacks a second field or holds an unparsable date sorts after all dated
+            ' entries; such entries are ordered among themselves by text.
+            Dim d1 As Date, d2 As Date
+            Dim has1 As Boolean = TryGetDate(s1, d1)
+            Dim has2 As Boolean = TryGetDate(s2, d2)
+            If has1 AndAlso has2 Then
+                result = Date.Compare(d1, d2)
+            ElseIf has1 <> has2 Then
+                result = If(has1, -1, 1)
+            End If
 
             ' sort by text if date is the same
             If result = 0 Then
@@ -111,5 +118,9 @@ Public Class DateListComparer
         End Try
         Return result
 
+    End Function
+
+    Private Shared Function TryGetDate(parts() As String, ByRef d As Date) As Boolean
+        Return parts.Length > 1 AndAlso Date.TryParse(parts(1).Replace(" Installed On: ", String.Empty), d)
     End Function
 End Class
