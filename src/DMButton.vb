@@ -8,6 +8,7 @@ Public Class DMButton
     Dim _OriginalBackColor As Color
     Dim _OriginalForeColor As Color
     Dim _OriginalFlatStyle As FlatStyle
+    Dim _OriginalFont As Font
 
     ''' <summary>
     ''' Nothing is captured or changed while in design mode, so the designer keeps the original
@@ -27,6 +28,7 @@ Public Class DMButton
                 _OriginalBackColor = Me.BackColor
                 _OriginalForeColor = Me.ForeColor
                 _OriginalFlatStyle = Me.FlatStyle
+                _OriginalFont = Me.Font
                 DmMain_DarkModeChangeEvent()
                 AddHandler dmMain.DarkModeChangeEvent, AddressOf DmMain_DarkModeChangeEvent
             End If
@@ -43,6 +45,7 @@ Public Class DMButton
             Me.BackColor = _OriginalBackColor
             Me.ForeColor = _OriginalForeColor
             Me.FlatStyle = _OriginalFlatStyle
+            Me.Font = _OriginalFont
         Else
             Me.BackColor = DMColors.Control
             Me.FlatStyle = FlatStyle.Flat
@@ -68,6 +71,11 @@ Public Class DMButton
         Me.UseVisualStyleBackColor = DefUseVisualStyleBackColor
         Me.Invalidate()
 
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf DmMain_DarkModeChangeEvent
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
