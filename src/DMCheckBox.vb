@@ -31,6 +31,10 @@ Public Class DMCheckBox
 
     End Sub
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf DmMain_DarkModeChangeEvent
+    End Sub
+
     Private Sub DmMain_DarkModeChangeEvent()
         Dim DefUseVisualStyleBackColor = Me.UseVisualStyleBackColor
 
