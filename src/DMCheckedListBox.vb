@@ -58,4 +58,13 @@ Public Class DMCheckedListBox
 
     End Sub
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+
+        If _Flag Then
+            _Flag = False
+            RemoveHandler dmMain.DarkModeChangeEvent, AddressOf DmMain_DarkModeChangeEvent
+        End If
+
+    End Sub
+
 End Class
