@@ -15,20 +15,24 @@ Public Class DMProgressBar
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim rect As Rectangle = e.ClipRectangle
+        Dim rect As Rectangle = Me.ClientRectangle
         ' The rectangle is shrunk by one pixel because DrawRectangle covers Width+1 by Height+1
         ' pixels. Without this, the right and bottom edges of the frame would fall outside the
         ' area.
         rect.Height -= 1
         rect.Width -= 1
 
-        e.Graphics.FillRectangle(New SolidBrush(DMColors.Background), rect)
-        e.Graphics.DrawRectangle(New Pen(DMColors.BorderColor), rect)
+        Using bgBrush As New SolidBrush(DMColors.Background)
+            e.Graphics.FillRectangle(bgBrush, rect)
+        End Using
+        Using borderPen As New Pen(DMColors.BorderColor)
+            e.Graphics.DrawRectangle(borderPen, rect)
+        End Using
 
         ' du kommer till denna punkt också om  Maximum = 0 därför blev det division med 0 om vi inte returnerar omedelbart
         If Me.Maximum < 1 Then Exit Sub
 
-        Dim bar As Rectangle = e.ClipRectangle
+        Dim bar As Rectangle = Me.ClientRectangle
         bar.X += 1
         ' The two pixels subtracted keep the fill inside the frame. With width 200, Value 50 and
         ' Maximum 100, the result is 200*0.5-2 = 98. With Value 0 the result is -2, and the next
@@ -41,7 +45,7 @@ Public Class DMProgressBar
         Dim GradientColor2 As Color = Color.DarkBlue
         ' The gradient runs vertically over the full control height. The colours go dark, light at
         ' 20–30%, and back to dark, which gives a lighter band near the top.
-        Dim gBrush As New Drawing2D.LinearGradientBrush(Point.Empty, New Point(0, Me.Height), GradientColor2, GradientColor1)
+        Using gBrush As New Drawing2D.LinearGradientBrush(Point.Empty, New Point(0, Me.Height), GradientColor2, GradientColor1)
         Dim SurroundingColors(3) As Color
         Dim myBlend As New ColorBlend()
         SurroundingColors(0) = GradientColor2
@@ -52,6 +56,7 @@ Public Class DMProgressBar
         myBlend.Positions = New Single() {0.0F, 0.2F, 0.3F, 1.0F}
         gBrush.InterpolationColors = myBlend
         e.Graphics.FillRectangle(gBrush, bar)
+        End Using
     End Sub
 
 End Class
@@ -95,7 +100,7 @@ Public Class DMRadioButton
             Me.ForeColor = DMColors.Text
             If String.IsNullOrEmpty(DarkMode.DMFont) = False Then
                 ' The dark-mode font keeps the current size. It is not replaced in light mode.
-                Me.Font = New Font(DarkMode.DMFont, Me.Font.Size)
+                Me.Font = New Font(DarkMode.DMFont, Me.Font.Size, Me.Font.Style)
             End If
         End If
 
@@ -103,6 +108,13 @@ Public Class DMRadioButton
 
         Me.Invalidate()
 
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
@@ -120,8 +132,10 @@ Public Class DMRendererMenuStripContextMenuStrip
         g.SmoothingMode = SmoothingMode.AntiAlias
         ' The tick uses fixed pixel coordinates rather than the item's image rectangle, so it is
         ' drawn at the same place on every item.
-        g.DrawLine(New Pen(color, 2.0F), 13, 11, 17, 14)
-        g.DrawLine(New Pen(color, 2.0F), 17, 14, 24, 6)
+        Using p As New Pen(color, 2.0F)
+            g.DrawLine(p, 13, 11, 17, 14)
+            g.DrawLine(p, 17, 14, 24, 6)
+        End Using
     End Sub
 
     Protected Overrides Sub OnRenderArrow(ByVal e As ToolStripArrowRenderEventArgs)
@@ -145,6 +159,7 @@ Public Class DMRendererMenuStripContextMenuStrip
 
     Protected Overrides Sub OnRenderItemText(ByVal e As ToolStripItemTextRenderEventArgs)
         Dim paint As Boolean
+        Dim dmFont As Font = Nothing
 
         If e.Item.Enabled Then
             If (Main.IsDarkMode = True) Then
@@ -153,12 +168,14 @@ Public Class DMRendererMenuStripContextMenuStrip
                 If Not (e.TextColor <> Color.Red AndAlso e.TextColor <> Color.DarkRed AndAlso e.TextColor <> Color.Blue) OrElse e.TextColor = Color.DarkBlue Then
                     e.TextColor = DMColors.Button_Lable_Highlight
                     If String.IsNullOrEmpty(DarkMode.DMFont) = False Then
-                        e.TextFont = New Font(DarkMode.DMFont, e.TextFont.Size)
+                        dmFont = New Font(DarkMode.DMFont, e.TextFont.Size)
+                        e.TextFont = dmFont
                     End If
                 Else
                     e.TextColor = DMColors.Text
                     If String.IsNullOrEmpty(DarkMode.DMFont) = False Then
-                        e.TextFont = New Font(DarkMode.DMFont, e.TextFont.Size)
+                        dmFont = New Font(DarkMode.DMFont, e.TextFont.Size)
+                        e.TextFont = dmFont
                     End If
                 End If
                 paint = True
@@ -174,6 +191,7 @@ Public Class DMRendererMenuStripContextMenuStrip
         ' is the text drawn here with the replaced colour and font.
         If paint Then
             TextRenderer.DrawText(e.Graphics, e.Text, e.TextFont, e.TextRectangle, e.TextColor, e.TextFormat)
+            If dmFont IsNot Nothing Then dmFont.Dispose()
         Else
             MyBase.OnRenderItemText(e)
         End If
@@ -562,11 +580,15 @@ Public Class DMTabControl
 
         Dim bg = Me.ClientRectangle
         Dim r = Me.DisplayRectangle
-        g.FillRectangle(New SolidBrush(colorBackground), bg)
+        Using bgBrush As New SolidBrush(colorBackground)
+            g.FillRectangle(bgBrush, bg)
+        End Using
         ' The frame is drawn Border3DSize outside the display rectangle so it surrounds the page
         ' area.
         r.Inflate(border, border)
-        g.DrawRectangle(New Pen(colorBorderColor), r)
+        Using borderPen As New Pen(colorBorderColor)
+            g.DrawRectangle(borderPen, r)
+        End Using
 
         Dim oClip = g.Clip
 
@@ -610,12 +632,18 @@ Public Class DMTabControl
         End If
 
         If Me.SelectedIndex = nIndex Then
-            g.FillPolygon(New SolidBrush(TabSelectedColor), tabPoints)
+            Using br As New SolidBrush(TabSelectedColor)
+                g.FillPolygon(br, tabPoints)
+            End Using
         Else
-            g.FillPolygon(New SolidBrush(tabPage.BackColor), tabPoints)
+            Using br As New SolidBrush(tabPage.BackColor)
+                g.FillPolygon(br, tabPoints)
+            End Using
         End If
 
-        g.DrawPolygon(New Pen(BorderColor), tabPoints)
+        Using borderPen As New Pen(BorderColor)
+            g.DrawPolygon(borderPen, tabPoints)
+        End Using
 
         If Me.SelectedIndex = nIndex Then
             ' These four lines, from Bottom-1 to Bottom+2, paint over the border between the
