@@ -185,7 +185,7 @@ Partial Public Class FrmMain
         Dim TempStr As String
         TheLoc = InStr(Str1, vbCr & Key, CompareMethod.Text)
         EndLoca = InStr(TheLoc + 1, Str1, vbCr, CompareMethod.Text)
-        If EndLoca - TheLoc - Start > 0 Then
+        If (TheLoc > 0 OrElse InStr(Str1, Key, CompareMethod.Text) = 1) AndAlso EndLoca - TheLoc - Start > 0 Then
             LocStart = TheLoc + Start
             TempStr = Mid(Str1, LocStart, EndLoca - TheLoc - Start)
         Else
