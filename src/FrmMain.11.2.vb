@@ -212,7 +212,10 @@ Partial Public Class FrmMain
             Select Case ComboBox21.Text
                 Case "Normal" : IconNonActivity = OriginalIcon
                 Case "Selected Icon" : IconNonActivity = New Icon(SelectedIcon)
-                Case Else : IconNonActivity = System.Drawing.Icon.FromHandle(CreateBitmapDisplayColors(True).GetHicon)
+                Case Else
+                    Using Bmp As Bitmap = CreateBitmapDisplayColors(True)
+                        IconNonActivity = IconFromBitmap(Bmp)
+                    End Using
             End Select
 
         Catch ex As Exception
@@ -235,6 +238,19 @@ Partial Public Class FrmMain
 
         ChangeFormIconDynamically()
     End Sub
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+    Private Function IconFromBitmap(ByVal Bmp As Bitmap) As Icon
+        Dim hIcon As IntPtr = Bmp.GetHicon()
+        Try
+            Using Temp As Icon = System.Drawing.Icon.FromHandle(hIcon)
+                Return CType(Temp.Clone(), Icon)
+            End Using
+        Finally
+            DestroyIcon(hIcon)
+        End Try
+    End Function
 
     Private Sub ChangeFormIconDynamically()
         If ScannerData1.Activity = False Then
