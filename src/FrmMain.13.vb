@@ -633,13 +633,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Lower = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallBand_Lower = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Lower = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallBand_Lower = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
                                                 ' Same conversion as Lower. "155.0MHz" stores
@@ -649,13 +649,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Center = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallBand_Center = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Center = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallBand_Center = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
                                                 ' Same conversion. "155.5MHz" stores 155,500,000 Hz.
@@ -666,13 +666,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Upper = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallBand_Upper = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Upper = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallBand_Upper = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
                                                 ' Same conversion. A span of "1MHz" stores 1,000,000
@@ -682,13 +682,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Span = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallBand_Span = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Span = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallBand_Span = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
                                                 ' Same conversion. A step of "6.25kHz" stores 6,250
@@ -698,13 +698,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Step = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallBand_Step = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallBand_Step = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallBand_Step = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
 
@@ -724,13 +724,13 @@ Partial Public Class FrmMain
                                                     If reader.Value.Contains("MHz") Then
                                                         MyStr = reader.Value.Replace("MHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallSettings_MF = CDbl(MyStr) * 1000000.0
+                                                            ScannerData1.WaterfallSettings_MF = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000000.0
                                                         End If
 
                                                     ElseIf reader.Value.Contains("kHz") Then
                                                         MyStr = reader.Value.Replace("kHz", String.Empty)
                                                         If IsNumericStr(MyStr) Then
-                                                            ScannerData1.WaterfallSettings_MF = CDbl(MyStr) * 1000.0
+                                                            ScannerData1.WaterfallSettings_MF = Double.Parse(MyStr, System.Globalization.CultureInfo.InvariantCulture) * 1000.0
                                                         End If
                                                     End If
                                                 Case Else
