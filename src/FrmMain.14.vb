@@ -397,7 +397,7 @@ Partial Public Class FrmMain
                 If LineData3.StartsWith("Limit Search") Then
                     ScannerData1.ChannelName = "Limit Search"
                 Else
-                    ScannerData1.ChannelName = LineData1.Trim
+                    ScannerData1.ChannelName = LineData3.Trim
                 End If
                 TempStr = LineData4.Substring(5, 11).Trim
                 If IsNumericStr(TempStr) Then ScannerData1.Frequency = TempStr
