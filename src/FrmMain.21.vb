@@ -80,10 +80,10 @@ Partial Public Class FrmMain
             Try
                 ' GetAssemblyName throws for a file that is not a .NET assembly. That lands in the
                 ' Catch, which reports the file as invalid and ends the program.
-                Dim FileNameVrsInfo As Version = AssemblyName.GetAssemblyName(FileName1).Version
-                ' Major and minor are joined into a number for the comparison. For example,
-                ' version 1.3 becomes "1.3", which is 1.3 and passes the 1.2 minimum.
-                If Val(CStr(FileNameVrsInfo.Major) & "." & CStr(FileNameVrsInfo.Minor)) < 1.2 Then
+                Dim FileNameVrsInfo As Version = AssemblyName.GetAssemblyName(General.AppPath() & FileName1).Version
+                ' Major and minor are compared as separate numbers. For example,
+                ' version 1.3 has major 1 and minor 3, and passes the 1.2 minimum.
+                If FileNameVrsInfo.Major < 1 OrElse (FileNameVrsInfo.Major = 1 AndAlso FileNameVrsInfo.Minor < 2) Then
                     General.Message(FileName1 & " Is An Older DLL Version And Not Compatible." & vbCr & vbCr & _
                                     "Reinstall ProScan To Insure The Correct DLL Version.")
                     End
@@ -101,7 +101,7 @@ Partial Public Class FrmMain
             End
         Else
             Try
-                Dim FileNameVrsInfo As Version = AssemblyName.GetAssemblyName(FileName2).Version
+                Dim FileNameVrsInfo As Version = AssemblyName.GetAssemblyName(General.AppPath() & FileName2).Version
                 If Val(CStr(FileNameVrsInfo.Major) & "." & CStr(FileNameVrsInfo.Minor)) < 1.0 Then
                     General.Message(FileName2 & " Is An Older DLL Version And Not Compatible." & vbCr & vbCr & _
                                     "Reinstall ProScan To Insure The Correct DLL Version.")
@@ -122,9 +122,9 @@ Partial Public Class FrmMain
             End
         End If
 
-        Dim FilePath As String = "Interop.Shell32.dll"
+        Dim FilePath As String = General.AppPath() & "Interop.Shell32.dll"
         Try
-            ' The relative path resolves against the current directory. Any failure to delete is
+            ' The file is looked for in the program folder. Any failure to delete is
             ' ignored so that startup continues.
             If File.Exists(FilePath) = True Then File.Delete(FilePath)
         Catch ex As Exception
