@@ -115,9 +115,12 @@ Partial Public Class FrmMain
         Dim newText As String
         Dim lines() As String
         Try
-            Main.ChannelLookupList.Clear()
+            If Not File.Exists(AppPath() & "Channel Lookup.txt") Then
+                Main.ChannelLookupList.Clear()
+            End If
             If File.Exists(AppPath() & "Channel Lookup.txt") Then
                 lines = File.ReadAllLines(AppPath() & "Channel Lookup.txt")
+                Main.ChannelLookupList.Clear()
                 For Each newText In lines
                     If newText <> String.Empty Then
                         'Remove Comments
@@ -628,6 +631,7 @@ Partial Public Class FrmMain
                     If fwatcher2 IsNot Nothing Then
                         RemoveHandler fwatcher2.Changed, AddressOf UIDLookupFileChanged
                         RemoveHandler fwatcher2.Deleted, AddressOf UIDLookupFileChanged
+                        fwatcher2.Dispose()
                         fwatcher2 = Nothing
                     End If
                     fwatcher2 = New IO.FileSystemWatcher()
@@ -642,6 +646,7 @@ Partial Public Class FrmMain
                 If fwatcher2 IsNot Nothing Then
                     RemoveHandler fwatcher2.Changed, AddressOf UIDLookupFileChanged
                     RemoveHandler fwatcher2.Deleted, AddressOf UIDLookupFileChanged
+                    fwatcher2.Dispose()
                     fwatcher2 = Nothing
                 End If
                 Button27.Enabled = False
@@ -654,6 +659,7 @@ Partial Public Class FrmMain
                     If fwatcher3 IsNot Nothing Then
                         RemoveHandler fwatcher3.Changed, AddressOf ChannelLookupFileChanged
                         RemoveHandler fwatcher3.Deleted, AddressOf ChannelLookupFileChanged
+                        fwatcher3.Dispose()
                         fwatcher3 = Nothing
                     End If
                     fwatcher3 = New IO.FileSystemWatcher()
@@ -668,6 +674,7 @@ Partial Public Class FrmMain
                 If fwatcher3 IsNot Nothing Then
                     RemoveHandler fwatcher3.Changed, AddressOf ChannelLookupFileChanged
                     RemoveHandler fwatcher3.Deleted, AddressOf ChannelLookupFileChanged
+                    fwatcher3.Dispose()
                     fwatcher3 = Nothing
                 End If
                 Button20.Visible = False
