@@ -525,13 +525,13 @@ Partial Public Class FrmMain
 
         'Order IP address
         Split = e.CellValue1.ToString.Split(".")
-        If Split.Length = 4 Then c1 = Split(1).PadLeft(3, "0") _
-        & Split(2).PadLeft(3, "0") & Split(3).PadLeft(3, "0") & Split(0).PadLeft(3, "0") _
+        If Split.Length = 4 Then c1 = Split(0).PadLeft(3, "0") _
+        & Split(1).PadLeft(3, "0") & Split(2).PadLeft(3, "0") & Split(3).PadLeft(3, "0") _
         Else c1 = DataGridView4.Rows(e.RowIndex1).Cells(1).Value
 
         Split = e.CellValue2.ToString.Split(".")
-        If Split.Length = 4 Then c2 = Split(1).PadLeft(3, "0") _
-        & Split(2).PadLeft(3, "0") & Split(3).PadLeft(3, "0") & Split(0).PadLeft(3, "0") _
+        If Split.Length = 4 Then c2 = Split(0).PadLeft(3, "0") _
+        & Split(1).PadLeft(3, "0") & Split(2).PadLeft(3, "0") & Split(3).PadLeft(3, "0") _
         Else c2 = DataGridView4.Rows(e.RowIndex2).Cells(1).Value
 
         'Add Port numbers
