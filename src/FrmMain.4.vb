@@ -210,8 +210,9 @@ Partial Public Class FrmMain
             SB.Append("# 4208 SYSTEM=West Valley" & NL)
             SB.Append("# Channel * SYSTEM=*Valley" & NL)
 
-            ' The header length is counted from the header itself, so the number of old lines
-            ' skipped below stays right if header lines are added or removed.
+            ' The header length is counted from the header itself. Within that many old lines, only
+            ' the leading blank and comment lines are dropped below, so a shorter old header loses no
+            ' entries.
             Dim LineCount As Integer = CountChar(SB.ToString, NL)
 
             Dim CurrentFileString As String = String.Empty
@@ -219,11 +220,14 @@ Partial Public Class FrmMain
             Dim ValuesWereFound As Boolean
             If File.Exists(PathFile) Then
                 CurrentFileString = File.ReadAllText(PathFile)
-                ' Existing lines from index LineCount on are treated as user entries. Everything
-                ' before that is taken as the old header and replaced.
-                Lines = CurrentFileString.Split(CChar(Environment.NewLine))
+                ' Existing lines from index LineCount on are treated as user entries. Before that,
+                ' the leading blank and comment lines are taken as the old header and replaced.
+                Lines = CurrentFileString.Split(New String() {ControlChars.CrLf, ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.None)
                 'make sure all SYS= and SITE= become SYSTEM=
-                For j = LineCount To Lines.Length - 1
+                Dim InHeader As Boolean = True
+                For j = 0 To Lines.Length - 1
+                    InHeader = InHeader AndAlso j < LineCount AndAlso (Lines(j).Trim = String.Empty OrElse Lines(j).Trim.StartsWith("#"))
+                    If InHeader Then Continue For
                     ' Older SYS= and SITE= keys are rewritten to SYSTEM=, so "4208 SITE=West
                     ' Valley" becomes "4208 SYSTEM=West Valley". String.Replace is case-sensitive
                     ' here, so lowercase "site=" is left as it is.
