@@ -462,13 +462,13 @@ Partial Public Class FrmMain
         ' ***********************************
 
         Dim TimerGeneralEventThread1_ As Thread
-        ' Only the first tick after loading starts this thread, because the flag is set here and
-        ' not cleared.
+        ' A tick starts this thread only when the previous one has finished, because the flag is
+        ' set here and cleared when the thread ends.
         If TimerGeneralEventThreadNotRunning0 = False Then
+            TimerGeneralEventThreadNotRunning0 = True
             Dim TimerGeneralEventThread0_ As Thread = New Thread(AddressOf TimerGeneralEventThread0)
             TimerGeneralEventThread0_.Name = "TimerGeneralEventThread0"
             TimerGeneralEventThread0_.Start()
-            TimerGeneralEventThreadNotRunning0 = True
         End If
 
         ' get the metadata once a second
@@ -520,6 +520,7 @@ Partial Public Class FrmMain
 
         UpdateGUI(UpdateGUICommands.GUIElapsedTime, Nothing) ' update time elapsed since the program started
         ThreadRunning = False
+        TimerGeneralEventThreadNotRunning0 = False
 
     End Sub
 
