@@ -75,6 +75,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub TrackBar10_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar10.ValueChanged
+        If Math.Max(0, CInt(TrackBar13.Value / 50) - 1) = TrackBar10.Value Then Exit Sub
         ' Maps the coarse slider's position v to v+1 steps of 50 Hz, so position 0 gives 50 Hz and
         ' position 19 gives 1000 Hz.
         TestToneFrequency = (TrackBar10.Value + 1) * 50 '50Hz to 10,000 Hz
@@ -89,8 +90,8 @@ Partial Public Class FrmMain
     Private Sub TrackBar13_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar13.ValueChanged
         TestToneFrequency = TrackBar13.Value
         ' CInt rounds halves to even. For 1225 Hz, 1225/50 = 24.5 rounds to 24, so the coarse
-        ' position is 23. If that moves TrackBar10, its handler sets TestToneFrequency to a
-        ' multiple of 50 (here 1200) and writes it back to TrackBar13. Below 26 Hz the position
+        ' position is 23. If that moves TrackBar10, its handler sees the fine slider already
+        ' matches that position and leaves TestToneFrequency and TrackBar13 as they are. Below 26 Hz the position
         ' would be -1, which the slider rejects, so it stays at 0.
         TrackBar10.Value = Math.Max(0, CInt(TestToneFrequency / 50) - 1) 'Center Frequency
         Label99.Text = CStr(TestToneFrequency)
@@ -282,13 +283,13 @@ Partial Public Class FrmMain
         Dim IPBNumeric As String
         Dim CSplited() As String = e.CellValue1.ToString.Split(CChar("."))
         If CSplited.Length = 4 Then
-            IPA = CSplited(1).PadLeft(3, "0"c) & CSplited(2).PadLeft(3, "0"c) & CSplited(3).PadLeft(3, "0"c) & CSplited(0).PadLeft(3, "0"c)
+            IPA = CSplited(0).PadLeft(3, "0"c) & CSplited(1).PadLeft(3, "0"c) & CSplited(2).PadLeft(3, "0"c) & CSplited(3).PadLeft(3, "0"c)
         Else
             IPA = CStr(DataGridView10.Rows(e.RowIndex1).Cells(1).Value)
         End If
         CSplited = e.CellValue2.ToString.Split(CChar("."))
         If CSplited.Length = 4 Then
-            IPB = CSplited(1).PadLeft(3, "0"c) & CSplited(2).PadLeft(3, "0"c) & CSplited(3).PadLeft(3, "0"c) & CSplited(0).PadLeft(3, "0"c)
+            IPB = CSplited(0).PadLeft(3, "0"c) & CSplited(1).PadLeft(3, "0"c) & CSplited(2).PadLeft(3, "0"c) & CSplited(3).PadLeft(3, "0"c)
         Else
             IPB = CStr(DataGridView10.Rows(e.RowIndex2).Cells(1).Value)
         End If
