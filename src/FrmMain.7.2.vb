@@ -359,7 +359,7 @@ Partial Public Class FrmMain
             End If
             ' Control characters 6 and 7 are removed from the system name before it is shown or
             ' used in the lookup below.
-            Main.ScannerData1.SystemName = STSArray(5).Replace(Chr(6), String.Empty).Replace(Chr(7), String.Empty).Trim
+            If STSArray.Length > 5 Then Main.ScannerData1.SystemName = STSArray(5).Replace(Chr(6), String.Empty).Replace(Chr(7), String.Empty).Trim
             Main.ScannerData1.GroupName = GLGArray(5).Trim
             Main.ScannerData1.ChannelName = GLGArray(6).Trim
 
@@ -401,11 +401,11 @@ Partial Public Class FrmMain
             End If
 
             For Each UIDStr In Main.UIDLookupList
-                SpacePosition = InStr(UIDStr, " ")
-                If SpacePosition > -1 Then
+                TempArray2 = UIDStr.Split(Chr(61))
+                SpacePosition = InStr(TempArray2(TempArray2.Length - 1), " ")
+                If SpacePosition > 0 Then
                     ' An entry split by "=" into two parts applies only when its left side equals
                     ' the current system name. An entry without "=" applies to every system.
-                    TempArray2 = UIDStr.Split(Chr(61))
                     If TempArray2.Length = 1 Then
                         If Main.ScannerData1.UID = Mid(TempArray2(0), 1, SpacePosition).Trim Then
                             Main.ScannerData1.UID = Mid(TempArray2(0), SpacePosition + 1).Trim
@@ -691,10 +691,13 @@ Partial Public Class FrmMain
                                 ' WMI's ExecutablePath is tried instead.
                                 ProcessFilename = ProcessName.MainModule.FileName
                             Catch MdlFlNmEx As Exception
-                                Dim query As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " + CStr(ProcessName.Id))
-                                For Each mo As System.Management.ManagementObject In query.Get()
-                                    ProcessFilename = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
-                                Next mo
+                                Using query As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_Process WHERE ProcessId  = " + CStr(ProcessName.Id))
+                                    Using results As System.Management.ManagementObjectCollection = query.Get()
+                                        For Each mo As System.Management.ManagementObject In results
+                                            ProcessFilename = mo("ExecutablePath").ToString.Replace(Chr(34), String.Empty)
+                                        Next mo
+                                    End Using
+                                End Using
                             End Try
 
                             sWinIcon = Nothing
@@ -703,14 +706,22 @@ Partial Public Class FrmMain
                                 sFile = New Main.SHFILEINFO()
                                 '    Use this to get the small Icon
                                 Main.SHGetFileInfo(ProcessFilename, CInt(0), sFile, System.Runtime.InteropServices.Marshal.SizeOf(sFile), &H101) 'SHGFI_ICON Or SHGFI_SMALLICON
-                                sWinIcon = System.Drawing.Icon.FromHandle(sFile.hIcon)
+                                sWinIcon = CType(System.Drawing.Icon.FromHandle(sFile.hIcon).Clone(), Icon)
+                                DestroyIconHandle(sFile.hIcon)
                             End If
 
                             ' The icon is scaled to 20 by 20 to fit the 21-pixel rows. A process
                             ' with no icon from either source fails here and is left out by the
                             ' outer Catch.
-                            sNewIcon = New Bitmap(sWinIcon.ToBitmap(), 20, 20)
-                            sWinIcon = System.Drawing.Icon.FromHandle(sNewIcon.GetHicon())
+                            Using sourceBitmap As Bitmap = sWinIcon.ToBitmap()
+                                sNewIcon = New Bitmap(sourceBitmap, 20, 20)
+                            End Using
+                            Dim sNewIconHandle As IntPtr = sNewIcon.GetHicon()
+                            Dim sScaledIcon As Icon = CType(System.Drawing.Icon.FromHandle(sNewIconHandle).Clone(), Icon)
+                            DestroyIconHandle(sNewIconHandle)
+                            sNewIcon.Dispose()
+                            sWinIcon.Dispose()
+                            sWinIcon = sScaledIcon
 
                             ' The value stored in the hidden column is the main window handle, not
                             ' the process ID.
@@ -723,6 +734,8 @@ Partial Public Class FrmMain
         Next
 
     End Sub
+
+    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
 
     Private Function GetWindowIcon(ByVal WindowHandle As IntPtr) As Icon
         ' Returns zero when the window has no small icon set. The caller then falls back to the
