@@ -446,6 +446,8 @@ Partial Public Class FrmMain
         ' as 07%), while Value takes the latest reading.
         FrmGraphs1.Graph9.Text3 = pSumCPU.ToString("00") & "%"
         FrmGraphs1.Graph9.Value = pCPU
+
+        pP.Dispose()
     End Sub
 #End Region
 
