@@ -210,10 +210,11 @@ Friend Module General
         If Not IsNumericStr(V10(2)) Then
             V10(2) = "00"
         End If
-        ' Weights are 100, 10 and 1. "1.2.3" gives 100 + 20 + 3 = 123 and "1.3" gives 130, so v2 =
-        ' "1.3" counts as newer than v1 = "1.2.3".
-        v1 = CStr(100 * CInt(V10(0)) + 10 * CInt(V10(1)) + 1 * CInt(V10(2)))
+        ' Weights are 10000, 100 and 1. "1.2.3" gives 10000 + 200 + 3 = 10203 and "1.3" gives 10300,
+        ' so v2 = "1.3" counts as newer than v1 = "1.2.3".
+        v1 = CStr(10000 * CInt(V10(0)) + 100 * CInt(V10(1)) + 1 * CInt(V10(2)))
 
+        v2 = v2.Replace("Build", ".").Replace("build", ".").Replace(" ", ".")
         If CountChar(v2, ".") = 0 Then
             v2 &= ".0.0"
         ElseIf CountChar(v2, ".") = 1 Then
@@ -232,7 +233,7 @@ Friend Module General
         If Not IsNumericStr(V20(2)) Then
             V20(2) = "00"
         End If
-        v2 = CStr(100 * CInt(V20(0)) + 10 * CInt(V20(1)) + 1 * CInt(V20(2)))
+        v2 = CStr(10000 * CInt(V20(0)) + 100 * CInt(V20(1)) + 1 * CInt(V20(2)))
         ' Equal versions return False.
         If CInt(v2) > CInt(v1) Then
             Return True
