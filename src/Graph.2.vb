@@ -55,7 +55,9 @@ Public Class Graph
             _List.Add(value)
             ' Keeps at most one point per pixel column, less a 3-pixel margin, dropping the
             ' oldest.
-            If _List.Count > _PictureBoxWidth - 3 Then _List.RemoveAt(0)
+            While _List.Count > 0 AndAlso _List.Count > _PictureBoxWidth - 3
+                _List.RemoveAt(0)
+            End While
             PictureBox1.Invalidate()
         End Set
     End Property
