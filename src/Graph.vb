@@ -49,7 +49,9 @@ Public Class Graph
         GraphicManager.MaximumBuffer = New Size(Width + 1, Height + 1)
         ' The old buffer fits the old dimensions, so a buffer matching the current size is taken
         ' on every resize.
-        ManagedBackBuffer = GraphicManager.Allocate(CreateGraphics(), New Rectangle(0, 0, Width, Height))
+        Using target As Graphics = CreateGraphics()
+            ManagedBackBuffer = GraphicManager.Allocate(target, New Rectangle(0, 0, Width, Height))
+        End Using
 
         DrawToBuffer()
     End Sub
