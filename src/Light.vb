@@ -45,6 +45,7 @@ Public Class Light
 
             ' The fill and the black outline share the same bounds, so they line up.
             g.FillEllipse(lb, 0, 0, w - 3, h - 3)                           'fill light
+            lb.Dispose()
             g.DrawEllipse( _
                     Pens.Black, _
                     0, 0, w - 3, h - 3)                                     'draw its border
@@ -62,6 +63,7 @@ Public Class Light
             End If
 
             g.FillRectangle(lb, 0, 0, w - 3, h - 3)                         'fill light
+            lb.Dispose()
             g.DrawRectangle( _
                 Pens.Black, _
                 0, 0, w - 3, h - 3)                                         'draw its border
