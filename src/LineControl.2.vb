@@ -22,8 +22,10 @@ Public Class LineControl
 
     Private Sub LineControl_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         With e.Graphics
-            .DrawLine(New Pen(_LineColor, 1), 0, 1, Width, 1)
-            .DrawLine(New Pen(_ShadeColor, 1), 0, 3, Width, 3)
+            Using linePen As New Pen(_LineColor, 1), shadePen As New Pen(_ShadeColor, 1)
+                .DrawLine(linePen, 0, 1, Width, 1)
+                .DrawLine(shadePen, 0, 3, Width, 3)
+            End Using
         End With
     End Sub
 
