@@ -44,10 +44,12 @@ Public Class MyColorComboBox
                         ResizedBMP = New Bitmap(IconBMP.Width, IconBMP.Height)
                         ' The icon is scaled into the top-left 14×14 pixels of a canvas the size
                         ' of the source image.
-                        Graphics.FromImage(ResizedBMP).DrawImage(IconBMP, 0, 0, 14, 14)
+                        Using g As Graphics = Graphics.FromImage(ResizedBMP)
+                            g.DrawImage(IconBMP, 0, 0, 14, 14)
+                        End Using
 
                         Dim ResizedIcon As Icon = Icon.FromHandle(ResizedBMP.GetHicon)
-                        e.Graphics.DrawIcon(ResizedIcon.Clone, 5 + intXAdjust, e.Bounds.Top + intYAdjust)
+                        e.Graphics.DrawIcon(ResizedIcon, 5 + intXAdjust, e.Bounds.Top + intYAdjust)
                         ' GetHicon creates a native handle that Icon.FromHandle does not own, so
                         ' it is released here by hand.
                         Native.DestroyIcon(ResizedIcon.Handle)
