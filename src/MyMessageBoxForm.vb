@@ -27,7 +27,8 @@ Public Class MyMessageBoxForm
 							ByVal DefaultButton As MessageBoxDefaultButton) As DialogResult
 
 		' Reentry guard: a second call while this instance is showing returns DialogResult.None at
-		' once. FormClosed clears the flag so the instance can be shown again.
+		' once. FormClosed, or a failure before the dialog shows, clears the flag so the instance can
+		' be shown again.
 		If _AlreadyShowing = True Then Return DialogResult.None
 		_AlreadyShowing = True
 
@@ -90,6 +91,7 @@ Public Class MyMessageBoxForm
 			Return Me.ShowDialog(owner)
 
 		Catch ex As Exception
+			_AlreadyShowing = False
 		End Try
 
 		Return DialogResult.None
@@ -246,18 +248,19 @@ Public Class MyMessageBoxForm
 		Dim sizeWidth As Integer = 0
 		Dim sizeHeight As Integer = 0
 		Dim captionSizeWidth As Integer = 0
+		Dim measureFont As New Font(FONTNAME, _fontsize)
 
 		For Each line As String In lines
 			' TextRenderer can't handle tabs - so replace them by spaces
 			line = line.Replace(vbTab, "      ")
 
 			' Gets the size required for displaying the line
-			sizeWidth = TextRenderer.MeasureText(line, New Font(FONTNAME, _fontsize)).Width
+			sizeWidth = TextRenderer.MeasureText(line, measureFont).Width
 			' sizeHeight keeps the widest line width, not a height.
 			If sizeWidth > sizeHeight Then sizeHeight = sizeWidth
 		Next
 		' Gets the size required for displaying the caption
-		captionSizeWidth = TextRenderer.MeasureText(caption, New Font(FONTNAME, _fontsize)).Width
+		captionSizeWidth = TextRenderer.MeasureText(caption, measureFont).Width
 
 		' Width is the text start, plus the widest line, plus 31 px of margin, or the caption
 		' width if that is larger. For example, 66 + 200 + 31 = 297.
@@ -269,7 +272,8 @@ Public Class MyMessageBoxForm
 
 		' For example, with a line height of 15, three lines give 44 + 45 + 26 + 40 = 155, which
 		' MaximumSize may reduce.
-		Dim height As Integer = Me.RichTextBox1.Top + TextRenderer.MeasureText("A", New Font(FONTNAME, _fontsize)).Height * (lines.Length) + Me.Button1.Height + 40
+		Dim height As Integer = Me.RichTextBox1.Top + TextRenderer.MeasureText("A", measureFont).Height * (lines.Length) + Me.Button1.Height + 40
+		measureFont.Dispose()
 
 		Me.Size = New Size(width, height)
 	End Sub
@@ -316,7 +320,9 @@ Public Class MyMessageBoxForm
 	End Sub
 	Private Sub MyMessageBoxForm_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
 		' Draws a border
-		e.Graphics.DrawRectangle(New Pen(Main.TitleColor, 1), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+		Using borderPen As New Pen(Main.TitleColor, 1)
+			e.Graphics.DrawRectangle(borderPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+		End Using
 	End Sub
 
 	''' <summary>
@@ -325,7 +331,9 @@ Public Class MyMessageBoxForm
 	''' </summary>
 	Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
 		' Draws background of the title
-		e.Graphics.FillRectangle(New SolidBrush(Main.TitleColor), New Rectangle(0, 0, Me.Width - 1, Me.Label1.Bottom))
+		Using titleBrush As New SolidBrush(Main.TitleColor)
+			e.Graphics.FillRectangle(titleBrush, New Rectangle(0, 0, Me.Width - 1, Me.Label1.Bottom))
+		End Using
 	End Sub
 	''' <summary>
 	''' The factor is clamped to the range 0.2 to 1.0.
