@@ -108,6 +108,7 @@ Public Class WaveOut
             Exit Sub
         End If
         ReDim _WaveHeader(_Buffers - 1)
+        _HeaderHandle = System.Runtime.InteropServices.GCHandle.Alloc(_WaveHeader, System.Runtime.InteropServices.GCHandleType.Pinned)
         For _CountBuffer = 0 To _Buffers - 1
             ' Each header owns 125000 bytes. WaveOutPlay copies Buffer.Length * 2 bytes into it,
             ' so a play buffer must hold at most 62500 samples.
@@ -159,11 +160,11 @@ Public Class WaveOut
             ' Reset comes first so the device hands back all queued headers. Unpreparing and
             ' freeing memory the device still holds must come after it.
             waveOutReset(_WavePtr)
-            If _HeaderHandle.IsAllocated Then _HeaderHandle.Free()
             For _CountBuffer = 0 To _Buffers - 1
                 waveOutUnprepareHeader(_WavePtr, _WaveHeader(_CountBuffer), Runtime.InteropServices.Marshal.SizeOf(_WaveHeader(_CountBuffer)))
                 Runtime.InteropServices.Marshal.FreeHGlobal(_WaveHeader(_CountBuffer).lpData)
             Next
+            If _HeaderHandle.IsAllocated Then _HeaderHandle.Free()
             waveOutClose(_WavePtr)
             _WavePtr = IntPtr.Zero
             _WavePtr = Nothing
