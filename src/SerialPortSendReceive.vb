@@ -265,6 +265,7 @@ Module SerialPortSendReceive
         Static flag As Boolean
         If flag = True Then Exit Sub
         flag = True
+        Try
         ' Six passes 25 ms apart catch bytes the scanner is still sending.
         For j = 0 To 5
             If ProgramClosing = True Then Exit For
@@ -275,7 +276,9 @@ Module SerialPortSendReceive
             SerialPort1.DiscardInBuffer()
             Dim buffer As String = SerialPort1.ReadExisting
         Next
-        flag = False
+        Finally
+            flag = False
+        End Try
     End Sub
 
     Sub KEYtxPoll(ByVal Key As String)
