@@ -107,7 +107,9 @@ Public Class UnhandledExceptionManager
             .Tag = ScreenshotFullPath
         End With
         ' This class does not implement IWin32Window, so the dialog is shown without an owner.
-        Return Dlg.ShowDialog(TryCast(Me, IWin32Window))
+        Dim DlgResult As System.Windows.Forms.DialogResult = Dlg.ShowDialog(TryCast(Me, IWin32Window))
+        Dlg.Dispose()
+        Return DlgResult
     End Function
 
     Private Function ParentAssembly() As System.Reflection.Assembly
@@ -141,7 +143,9 @@ Public Class UnhandledExceptionManager
         ' Both DCs are released before saving, since the Graphics stays locked while its HDC is
         ' held.
         G.ReleaseHdc(bitBltDC)
+        G.Dispose()
         ReleaseDC(0, sshDC)
         B.Save(strFilename, System.Drawing.Imaging.ImageFormat.Png)
+        B.Dispose()
     End Sub
 End Class
