@@ -56,7 +56,7 @@ Public Class UnhandledExceptionManager
 
 
     Private Function ShowDialog(ByVal errorstr As String, ByVal IgnoreBtn As Boolean) As DialogResult
-        Dim ExceptionDialog As New FrmUnhandledExceptionDialog
+        Using ExceptionDialog As New FrmUnhandledExceptionDialog
         With ExceptionDialog
             .Text = ExceptionDialog.Text
             .TextBox1.Text = errorstr
@@ -67,6 +67,7 @@ Public Class UnhandledExceptionManager
         ' This class does not implement IWin32Window, so TryCast yields Nothing and the modal
         ' dialog gets no explicit owner.
         Return ExceptionDialog.ShowDialog(TryCast(Me, IWin32Window))
+        End Using
     End Function
 
 End Class
