@@ -575,7 +575,7 @@ Public Class WaveIn
                 LongLevelCount += 1
             End If
         Next Index
-        If LeftLineLevel > 0 AndAlso SilenceRangeStart < 0 Then
+        If LeftLineLevel > 0 AndAlso SilenceRangeStart < -2 Then
             LeftChannelSilent = False
         End If
 
@@ -697,7 +697,7 @@ Public Class WaveIn
                 LongLevelCount += 1
             End If
         Next Index
-        If RightLineLevel > 0 AndAlso SilenceRangeStart < 0 Then
+        If RightLineLevel > 0 AndAlso SilenceRangeStart < -2 Then
             RightChannelSilent = False
         End If
 
@@ -875,7 +875,7 @@ Public Class WaveIn
         ' Meter events are sent at most once per 50 stopwatch units, and only when a level changed
         ' or during audio tests.
         If CDbl(myStopWatch1.Peek) > 50 Then
-            If LastLeftMeterLevel <> LeftMeterLevel OrElse LastRightMeterLevel <> RightMeterLevel OrElse (CaptureTestToneOn AndAlso AudioTestService = "Source Client" AndAlso _Type = 1) OrElse (AudioTestService = "Web Server" AndAlso _Type = 2) Then
+            If LastLeftMeterLevel <> LeftMeterLevel OrElse LastRightMeterLevel <> RightMeterLevel OrElse (CaptureTestToneOn AndAlso AudioTestService = "Source Client" AndAlso _Type = 1) OrElse (CaptureTestToneOn AndAlso AudioTestService = "Web Server" AndAlso _Type = 2) Then
                 ' Payload: service, the two meter bar values (dB + 90, the form's meter scale:
                 ' it shows a meter value less 90 as dB), then the two indicator levels in dB.
                 Select Case _Type
@@ -910,6 +910,11 @@ Public Class WaveIn
                     Static LeftWaveCache() As Double = New Double() {}
                     ReDim Preserve LeftWaveCache(LeftWaveCache.Length + LeftChannelDB.Length - 1)
                     Array.Copy(LeftChannelDB, 0, LeftWaveCache, LeftWaveCache.Length - LeftChannelDB.Length, LeftChannelDB.Length)
+
+                    Static RightWaveCache() As Double = New Double() {}
+                    ReDim Preserve RightWaveCache(RightWaveCache.Length + RightChannelDB.Length - 1)
+                    Array.Copy(RightChannelDB, 0, RightWaveCache, RightWaveCache.Length - RightChannelDB.Length, RightChannelDB.Length)
+
                     If LeftWaveCache.Length < 320 Then
                         Exit Select
                     End If
@@ -920,9 +925,6 @@ Public Class WaveIn
                     LeftWaveCache = TempWaveCacheLeftB
                     LeftChannelDB = TempWaveCacheLeftA
 
-                    Static RightWaveCache() As Double = New Double() {}
-                    ReDim Preserve RightWaveCache(RightWaveCache.Length + RightChannelDB.Length - 1)
-                    Array.Copy(RightChannelDB, 0, RightWaveCache, RightWaveCache.Length - RightChannelDB.Length, RightChannelDB.Length)
                     If RightWaveCache.Length < 320 Then
                         Exit Select
                     End If
