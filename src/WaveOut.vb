@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Plays 16-bit stereo PCM through the Windows waveOut functions in Native. The constructor opens
 ''' the device and prepares a ring of _Buffers headers, each with its own unmanaged block.
-''' WaveOutPlay copies samples into the next header in turn and queues it. Close, reached through
+''' WaveOutPlay copies samples into the next header in turn and queues it; while that header is
+''' still queued, the block is dropped. Close, reached through
 ''' Dispose or a new InitWaveOut, resets the device and releases the headers and blocks.
 ''' _WaveOutRunning is set only after every header is prepared, so a failed open leaves playback
 ''' doing nothing.
@@ -47,6 +48,8 @@ Public Class WaveOut
         If _WavePtr = IntPtr.Zero Then Exit Sub
         If _CountBuffer >= _Buffers Then _CountBuffer = 0
         If _WaveHeader(_CountBuffer).lpData = IntPtr.Zero Then Exit Sub
+        ' WHDR_INQUEUE (&H10): the device still holds this header, so its block cannot be reused yet.
+        If (_WaveHeader(_CountBuffer).dwFlags And &H10) <> 0 Then Exit Sub
         If _WaveOutRunning = False Then Exit Sub
         Try
             ' Samples are interleaved left and right shorts, so the byte length is twice the

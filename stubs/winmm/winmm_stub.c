@@ -10,7 +10,8 @@
  * WINMM_STUB_TONE Hz (default 1000) at -6 dBFS. A filled buffer gets dwBytesRecorded and
  * WHDR_DONE, then the CALLBACK_EVENT event is set or the CALLBACK_FUNCTION proc is called.
  * Playback: one device ("Stub Speakers"). Each waveOutWrite appends its bytes (raw PCM in the
- * opened format) to the file named by WINMM_STUB_OUT; a buffer stays queued for its play time.
+ * opened format) to the file named by WINMM_STUB_OUT; a buffer stays queued for its play time,
+ * then a thread marks it WHDR_DONE, as the device does.
  * WINMM_STUB_NDEVS / WINMM_STUB_NAME set the capture device count and name, WINMM_STUB_OUT_NDEVS
  * the playback device count (1; with 0, opening playback fails as with no sound card).
  *
@@ -541,6 +542,10 @@ typedef struct {
     FILE *out;
     double opened, play_end;
     uintptr_t generation;   /* bumped by waveOutReset */
+    WAVEHDR **queued;       /* written buffers not yet marked done */
+    size_t nqueued, cap;
+    pthread_t thread;
+    int has_thread, quit;
     pthread_mutex_t mu;
 } WAVEOUT;
 
@@ -559,7 +564,33 @@ static WAVEOUT *out_get(void *h)
 static void out_settle(WAVEOUT *o, WAVEHDR *hdr)
 {
     if ((hdr->dwFlags & WHDR_INQUEUE) && ((uintptr_t)hdr->lpNext != o->generation || (now_s() - o->opened) * 1000.0 >= hdr->reserved))
-        hdr->dwFlags = (hdr->dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
+        __atomic_store_n(&hdr->dwFlags, (hdr->dwFlags & ~WHDR_INQUEUE) | WHDR_DONE, __ATOMIC_RELEASE);
+}
+
+/* Marks the queued buffers whose play time has passed (or all, after a reset) done; called with
+ * o->mu held. */
+static void out_settle_all(WAVEOUT *o)
+{
+    size_t k = 0;
+    for (size_t i = 0; i < o->nqueued; i++) {
+        out_settle(o, o->queued[i]);
+        if (o->queued[i]->dwFlags & WHDR_INQUEUE) o->queued[k++] = o->queued[i];
+    }
+    o->nqueued = k;
+}
+
+static void *out_thread(void *arg)
+{
+    WAVEOUT *o = arg;
+    pthread_mutex_lock(&o->mu);
+    while (!o->quit) {
+        out_settle_all(o);
+        pthread_mutex_unlock(&o->mu);
+        sleep_until(now_s() + 0.005);
+        pthread_mutex_lock(&o->mu);
+    }
+    pthread_mutex_unlock(&o->mu);
+    return NULL;
 }
 
 uint32_t waveOutGetNumDevs(void) { return (uint32_t)env_int("WINMM_STUB_OUT_NDEVS", 1); }
@@ -603,6 +634,7 @@ uint32_t waveOutOpen(void **ph, uint32_t id, const WAVEFORMAT16 *fmt, uintptr_t 
     }
     o->opened = o->play_end = now_s();
     pthread_mutex_init(&o->mu, NULL);
+    if (pthread_create(&o->thread, NULL, out_thread, o) == 0) o->has_thread = 1;
     *ph = (void *)(o->serial * 16 + (uintptr_t)i + 1);
     return MMSYSERR_NOERROR;
 }
@@ -648,7 +680,13 @@ uint32_t waveOutWrite(void *h, WAVEHDR *hdr, uint32_t size)
     o->play_end += (double)len / o->fmt.nBlockAlign / o->fmt.nSamplesPerSec;
     hdr->reserved = (uint32_t)((o->play_end - o->opened) * 1000.0);
     hdr->lpNext = (WAVEHDR *)o->generation;
-    hdr->dwFlags = (hdr->dwFlags & ~WHDR_DONE) | WHDR_INQUEUE;
+    __atomic_store_n(&hdr->dwFlags, (hdr->dwFlags & ~WHDR_DONE) | WHDR_INQUEUE, __ATOMIC_RELEASE);
+    if (o->nqueued == o->cap) {
+        size_t cap = o->cap ? o->cap * 2 : 64;
+        WAVEHDR **q = realloc(o->queued, cap * sizeof *q);
+        if (q) { o->queued = q; o->cap = cap; }
+    }
+    if (o->nqueued < o->cap) o->queued[o->nqueued++] = hdr;
     pthread_mutex_unlock(&o->mu);
     return MMSYSERR_NOERROR;
 }
@@ -661,6 +699,7 @@ uint32_t waveOutReset(void *h)
     pthread_mutex_lock(&o->mu);
     o->play_end = now_s();
     o->generation++;
+    out_settle_all(o);
     pthread_mutex_unlock(&o->mu);
     return MMSYSERR_NOERROR;
 }
@@ -669,6 +708,11 @@ uint32_t waveOutClose(void *h)
 {
     WAVEOUT *o = out_get(h);
     if (!o) return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&o->mu);
+    o->quit = 1;
+    pthread_mutex_unlock(&o->mu);
+    if (o->has_thread) pthread_join(o->thread, NULL);
+    free(o->queued);
     if (o->out) fclose(o->out);
     pthread_mutex_destroy(&o->mu);
     pthread_mutex_lock(&g_out_mu);
