@@ -85,11 +85,19 @@ Public Class WebServerBasic : Implements IDisposable
                 ' AcceptTcpClient throw.
                 If _ServerRunning = False Then Exit Do
 
+                'Wait For a new connection in current thread; a failed
+                'accept while running is skipped and listening goes on
+                Dim oClient As TcpClient = Nothing
+                Try
+                    oClient = _ServerListener.AcceptTcpClient
+                Catch exAccept As SocketException When _ServerRunning
+                    Continue Do
+                End Try
+
                 'Start a New thread To handle the Client connection
-                'And wait For a new connection in current thread
                 ThreadPool.QueueUserWorkItem(New WaitCallback(AddressOf _
                                        HandleClientConnections),
-                                       CType(_ServerListener.AcceptTcpClient,
+                                       CType(oClient,
                                        Object))
 
             Loop
