@@ -5,6 +5,10 @@ Imports DarkMode
 ''' </summary>
 Public Class DMDataGridView : Inherits DataGridView
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
+
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
     'Variables to store original colors/styles
@@ -92,7 +96,9 @@ Public Class DMDataGridView : Inherits DataGridView
                             If hs.Visible AndAlso vs.Visible Then
                                 Dim w As Integer = vs.Size.Width
                                 Dim h As Integer = hs.Size.Height
-                                e1.Graphics.FillRectangle(New SolidBrush(DMColors.Background), Me.ClientRectangle.X + Me.ClientRectangle.Width - w - 1, Me.ClientRectangle.Y + Me.ClientRectangle.Height - h - 1, w, h)
+                                Using b As New SolidBrush(DMColors.Background)
+                                    e1.Graphics.FillRectangle(b, Me.ClientRectangle.X + Me.ClientRectangle.Width - w - 1, Me.ClientRectangle.Y + Me.ClientRectangle.Height - h - 1, w, h)
+                                End Using
                             End If
                         End If
                     End Sub
@@ -236,8 +242,10 @@ Public Class DMDataGridView : Inherits DataGridView
                 ' The text colour comes from the grid's default style, not from this cell's style.
                 Dim textColor As Color = Me.DefaultCellStyle.ForeColor
 
-                e.Graphics.FillPath(New SolidBrush(If(IsDarkMode = True, DMColors.Background, Color.WhiteSmoke)), rndPath)
-                e.Graphics.DrawPath(New Pen(If(IsDarkMode = True, Color.DarkGray, Color.LightGray)), rndPath)
+                Using br As New SolidBrush(If(IsDarkMode = True, DMColors.Background, Color.WhiteSmoke)), pn As New Pen(If(IsDarkMode = True, Color.DarkGray, Color.LightGray))
+                    e.Graphics.FillPath(br, rndPath)
+                    e.Graphics.DrawPath(pn, rndPath)
+                End Using
 
                 Dim stringSize As SizeF = e.Graphics.MeasureString(e.FormattedValue.ToString(), e.CellStyle.Font)
 
@@ -342,6 +350,10 @@ End Class
 ''' </summary>
 Public Class DMGroupBox : Inherits GroupBox
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
+
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
     'Variables to store original colors/styles
@@ -417,6 +429,9 @@ Public Class DMGroupBox : Inherits GroupBox
             g.DrawLine(borderPen, New Point(rect.X, rect.Y), New Point(rect.X + box.Padding.Left, rect.Y))
             'Top2
             g.DrawLine(borderPen, New Point(rect.X + box.Padding.Left + CInt(strSize.Width), rect.Y), New Point(rect.X + rect.Width, rect.Y))
+            borderPen.Dispose()
+            borderBrush.Dispose()
+            textBrush.Dispose()
         End If
     End Sub
 
@@ -427,6 +442,10 @@ End Class
 ''' error and falls back step by step.
 ''' </summary>
 Public Class DMLabel : Inherits Label
+
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
 
     Private _Flag As Boolean = False 'Set a flag so that this only runs once
 
@@ -540,6 +559,10 @@ End Class
 ''' </summary>
 Public Class DMLinkLabel : Inherits LinkLabel
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
+
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
     'Variables to store original colors/styles
@@ -594,6 +617,10 @@ End Class
 ''' A list box that swaps its background, text and border with the mode.
 ''' </summary>
 Public Class DMListBox : Inherits ListBox
+
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
 
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
@@ -661,6 +688,10 @@ End Class
 ''' </summary>
 Public Class DMPanel : Inherits Panel
 
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
+
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
     'Variables to store original colors/styles
@@ -711,6 +742,10 @@ End Class
 ''' A picture box that swaps its background and border with the mode.
 ''' </summary>
 Public Class DMPictureBox : Inherits PictureBox
+
+    Private Sub Me_Disposed() Handles Me.Disposed
+        If _Flag Then RemoveHandler dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+    End Sub
 
     Private _Flag As Boolean 'Set a flag so that this only runs once
 
