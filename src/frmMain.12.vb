@@ -172,7 +172,9 @@ Partial Public Class FrmMain
         TempString = String.Empty
         ' The alert colour is the second-to-last STS field. Only the seven listed colours are
         ' kept, and an upper-case GREEN is stored as LIME.
-        TempString = STSData(STSData.Length - 2)
+        If STSData.Length > 1 Then
+            TempString = STSData(STSData.Length - 2)
+        End If
         Select Case TempString.ToUpper()
             Case "BLUE", "RED", "MAGENTA", "GREEN", "CYAN", "YELLOW", "WHITE"
                 AlertColor = TempString.Replace("GREEN", "LIME")
