@@ -436,7 +436,7 @@ Partial Public Class FrmMain
 
                 ' In conventional mode, activity is set only when the W field starts with F. For
                 ' example, "F01554000" gives "155.4000".
-                If TempString.StartsWith("F") Then
+                If TempString.StartsWith("F") AndAlso TempString.Length > 4 Then
                     TempString = Mid(TempString, 2, 8).Insert(4, ".").TrimStart("0"c)
                     Main.ScannerData1.Frequency = TempString.Trim
                     Main.ScannerData1.Activity = True
@@ -683,7 +683,7 @@ Partial Public Class FrmMain
                     For Each TempStringC As String In Main.UIDLookupList
                         XX = InStr(TempStringC, " ", CompareMethod.Text)
 
-                        If XX > -1 Then
+                        If XX > 0 Then
 
                             ' Entries without "=" apply to every system. Entries with one "="
                             ' apply only when the text before it equals the current system name,
@@ -698,7 +698,8 @@ Partial Public Class FrmMain
 
                             ElseIf TempSplitArray.Length = 2 Then
                                 If TempSplitArray(0).Trim = Main.ScannerData1.SystemName.Trim Then
-                                    If Main.ScannerData1.UID = Mid(TempSplitArray(1), 1, XX).Trim Then
+                                    XX = InStr(TempSplitArray(1), " ", CompareMethod.Text)
+                                    If XX > 0 AndAlso Main.ScannerData1.UID = Mid(TempSplitArray(1), 1, XX).Trim Then
                                         Main.ScannerData1.UID = Mid(TempSplitArray(1), XX + 1).Trim
                                         Exit For
                                     End If
