@@ -725,6 +725,13 @@ Public Class DMTextBox
 
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
 End Class
 
 Public Class DMToolStripSeparator

@@ -265,6 +265,13 @@ Public Class DMButton
         Me.Invalidate()
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
 End Class
 
 Public Class DMCheckBox
@@ -309,6 +316,13 @@ Public Class DMCheckBox
         End If
         Me.UseVisualStyleBackColor = UVS
         Me.Invalidate()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
@@ -635,6 +649,13 @@ Public Class DMComboBox
         ' Leaving the control clears the hover state.
         _OverRegion = False
         Me.Invalidate(_Region)
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
