@@ -500,8 +500,22 @@ Friend Module General
     ''' </summary>
     Function DrawDisplayColorsIcon(ByVal SolidColor As Boolean) As Icon
         Using bmpIcon As Bitmap = CreateBitmapDisplayColors(SolidColor)
-            Return Icon.FromHandle(bmpIcon.GetHicon)
+            Return IconFromBitmap(bmpIcon)
         End Using
+    End Function
+
+    ''' <summary>
+    ''' An icon of Bmp that owns its own handle: the handle GetHicon makes is destroyed here.
+    ''' </summary>
+    Function IconFromBitmap(ByVal Bmp As Bitmap) As Icon
+        Dim hIcon As IntPtr = Bmp.GetHicon
+        Try
+            Using TempIcon As Icon = Icon.FromHandle(hIcon)
+                Return CType(TempIcon.Clone, Icon)
+            End Using
+        Finally
+            DestroyIcon(hIcon)
+        End Try
     End Function
 
     ''' <summary>
@@ -546,7 +560,8 @@ Friend Module General
             End Try
         End Using
 
-        Return Icon.FromHandle(IconBorder.GetHicon)
+        DrawActivityIcon = IconFromBitmap(IconBorder)
+        IconBorder.Dispose()
     End Function
 
     'reference: https://docs.microsoft.com/en-us/windows/win32/shell/knownfolderid
