@@ -402,7 +402,7 @@ Partial Public Class FrmMain
 
         Try
 
-            ChannelLookupList.Clear()
+            If Not File.Exists(ProgramDataFilesPath & "Channel Lookup.txt") Then ChannelLookupList.Clear()
 
             If File.Exists(ProgramDataFilesPath & "Channel Lookup.txt") Then
 
@@ -411,6 +411,7 @@ Partial Public Class FrmMain
                 Dim i As Integer
 
                 Lines = File.ReadAllLines(ProgramDataFilesPath & "Channel Lookup.txt")
+                ChannelLookupList.Clear()
                 For Each s In Lines
                     s = s.Trim
                     If s <> String.Empty Then
