@@ -527,6 +527,7 @@ Partial Public Class FrmMain
                 If Not fwatcherUIDLookup Is Nothing Then
                     RemoveHandler fwatcherUIDLookup.Changed, AddressOf UIDLookupFileChanged
                     RemoveHandler fwatcherUIDLookup.Deleted, AddressOf UIDLookupFileChanged
+                    fwatcherUIDLookup.Dispose()
                     fwatcherUIDLookup = Nothing
                 End If
 
@@ -549,6 +550,7 @@ Partial Public Class FrmMain
                 If Not fwatcherUIDLookup Is Nothing Then
                     RemoveHandler fwatcherUIDLookup.Changed, AddressOf UIDLookupFileChanged
                     RemoveHandler fwatcherUIDLookup.Deleted, AddressOf UIDLookupFileChanged
+                    fwatcherUIDLookup.Dispose()
                     fwatcherUIDLookup = Nothing
                 End If
 
@@ -572,6 +574,7 @@ Partial Public Class FrmMain
                 If Not fwatcherChannelLookup Is Nothing Then
                     RemoveHandler fwatcherChannelLookup.Changed, AddressOf ChannelLookupFileChanged
                     RemoveHandler fwatcherChannelLookup.Deleted, AddressOf ChannelLookupFileChanged
+                    fwatcherChannelLookup.Dispose()
                     fwatcherChannelLookup = Nothing
                 End If
 
@@ -589,6 +592,7 @@ Partial Public Class FrmMain
                 If Not fwatcherChannelLookup Is Nothing Then
                     RemoveHandler fwatcherChannelLookup.Changed, AddressOf ChannelLookupFileChanged
                     RemoveHandler fwatcherChannelLookup.Deleted, AddressOf ChannelLookupFileChanged
+                    fwatcherChannelLookup.Dispose()
                     fwatcherChannelLookup = Nothing
                 End If
 
