@@ -32,7 +32,7 @@ Partial Public Class FrmMain
 
                 Temp = GetData(InData, "W", 6)
 
-                If Temp.StartsWith("F") Then
+                If Temp.StartsWith("F") AndAlso Temp.Length > 4 Then
 
                     ' Worked example: a field "F01234567" gives Mid "01234567", Insert gives
                     ' "0123.4567", and TrimStart gives "123.4567". Only the eight characters after
