@@ -77,7 +77,7 @@ Friend Module General
 
     Function HttpDownloadString(ByVal RequestString As String, Optional ByVal Encoding1 As Text.Encoding = Nothing) As String
         Try
-            Dim Client As New System.Net.WebClient
+            Using Client As New System.Net.WebClient
             If Encoding1 Is Nothing Then
                 ' With no encoding supplied, the response is decoded with the fixed code page
                 ' 28591.
@@ -88,6 +88,7 @@ Friend Module General
             ' Any failure, including an HTTP error status, returns an empty string, so callers
             ' cannot tell an error from an empty body.
             Return Client.DownloadString(RequestString)
+            End Using
         Catch ex As Exception
             Return String.Empty
         End Try
@@ -95,11 +96,12 @@ Friend Module General
 
     Function HTTPUploadString(ByVal uriString As String, ByVal Data As String) As String
         Try
-            Dim Client As New System.Net.WebClient
+            Using Client As New System.Net.WebClient
             Client.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
             ' Data is sent as given, so form fields must already be URL-encoded. Failures return
             ' an empty string.
             Return Client.UploadString(uriString, Data)
+            End Using
         Catch ex As Exception
             Return String.Empty
         End Try
