@@ -115,7 +115,9 @@ Public Class Graph
                 _List.Add(value)
                 ' Keeps at most Width - 3 readings by dropping the oldest, which scrolls the trace
                 ' left; at width 444 it holds 441.
-                If _List.Count > Width - 3 Then _List.RemoveAt(0)
+                While _List.Count > 0 AndAlso _List.Count > Width - 3
+                    _List.RemoveAt(0)
+                End While
             End If
             ' Redraws even when not plotting, which also shows any new label text.
             DrawToBuffer()
