@@ -12,9 +12,16 @@ Public Class DateListComparer
         Try
             lx = x.Split(","c)
             ly = y.Split(","c)
-            ' An entry with no comma or an unparsable date throws here and is caught, so res stays
-            ' 0 and the pair counts as equal.
-            res = Date.Compare(Convert.ToDateTime(lx(1).Replace(" Installed On: ", String.Empty)), Convert.ToDateTime(ly(1).Replace(" Installed On: ", String.Empty)))
+            ' An entry with no comma or an unparsable date sorts after all dated entries; such
+            ' entries are ordered among themselves by name.
+            Dim dx, dy As Date
+            Dim hx As Boolean = lx.Length > 1 AndAlso Date.TryParse(lx(1).Replace(" Installed On: ", String.Empty), dx)
+            Dim hy As Boolean = ly.Length > 1 AndAlso Date.TryParse(ly(1).Replace(" Installed On: ", String.Empty), dy)
+            If hx AndAlso hy Then
+                res = Date.Compare(dx, dy)
+            ElseIf hx <> hy Then
+                res = If(hx, -1, 1)
+            End If
             If res = 0 Then
                 res = String.Compare(lx(0), ly(0))
             End If
