@@ -38,26 +38,31 @@ Public Class PlayMP3_F
 End Class
 
 ''' <summary>
-''' Same flow as PlayMP3_F, but it uses WaveOut and an AudioFileReader that reads temp.mp3 straight
-''' from disk.
+''' Same flow as PlayMP3_F, but it uses WaveOut and an AudioFileReader that reads a temp file
+''' straight from disk.
 ''' </summary>
 Public Class PlayMP3_E
     Public Shared Sub Play(ByVal MP3Bytes As Byte())
-        Dim TempFile As String = "temp.mp3"
-        System.IO.File.Delete(TempFile)
+        Dim TempFile As String = "temp_" & Guid.NewGuid().ToString("N") & ".mp3"
         System.IO.File.WriteAllBytes(TempFile, MP3Bytes)
 
-        Dim Player As IWavePlayer = New NAudio.Wave.WaveOut
-        Dim Reader As New AudioFileReader(TempFile)
-        Player.Init(Reader)
-        Player.Play()
-        Do While Player.PlaybackState = PlaybackState.Playing
-            System.Windows.Forms.Application.DoEvents()
-        Loop
-        Player.Stop()
-        ' The reader is released before the player, which closes its handle on temp.mp3.
-        Reader.Dispose()
-        Player.Dispose()
+        Dim Player As IWavePlayer = Nothing
+        Dim Reader As AudioFileReader = Nothing
+        Try
+            Player = New NAudio.Wave.WaveOut
+            Reader = New AudioFileReader(TempFile)
+            Player.Init(Reader)
+            Player.Play()
+            Do While Player.PlaybackState = PlaybackState.Playing
+                System.Windows.Forms.Application.DoEvents()
+            Loop
+        Finally
+            If Player IsNot Nothing Then Player.Stop()
+            ' The reader is released before the player, which closes its handle on the temp file.
+            If Reader IsNot Nothing Then Reader.Dispose()
+            If Player IsNot Nothing Then Player.Dispose()
+            System.IO.File.Delete(TempFile)
+        End Try
     End Sub
 End Class
 
