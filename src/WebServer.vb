@@ -147,7 +147,13 @@ Public Class WebServer : Implements IDisposable
             Do
                 If _ServerRunning = False Then Exit Do
                 'a thread of its own per client, since a stream listener keeps it for as long as it listens
-                Dim Client As TcpClient = _ServerListener.AcceptTcpClient
+                'a failed accept while running is skipped and listening goes on
+                Dim Client As TcpClient = Nothing
+                Try
+                    Client = _ServerListener.AcceptTcpClient
+                Catch exAccept As SocketException When _ServerRunning
+                    Continue Do
+                End Try
                 Dim t As New Thread(AddressOf HandleClientConnections)
                 t.IsBackground = True
                 t.Start(Client)
