@@ -134,6 +134,8 @@ Public Class WaveOut
             _CountBuffer = 0
         End If
         If _WaveHeader(_CountBuffer).lpData = IntPtr.Zero Then Exit Sub
+        ' WHDR_INQUEUE (&H10): the device still holds this header, so its block cannot be reused yet.
+        If (_WaveHeader(_CountBuffer).dwFlags And &H10) <> 0 Then Exit Sub
         Try
             Runtime.InteropServices.Marshal.Copy(Buffer, 0, _WaveHeader(_CountBuffer).lpData, Buffer.Length)
             ' The length is in bytes and each Short is two bytes. This replaces the 50000 set when
