@@ -219,6 +219,39 @@ Public Class AudioTests
     End Sub
 
     ''' <summary>
+    ''' Source monitoring reports missing audio once the whole 20 minutes it looks back over are
+    ''' silent, and not before.
+    ''' </summary>
+    <Fact>
+    Public Sub TwentySilentMinutesAreReportedAsMissingAudio()
+        Dim Err As String = Nothing
+        Dim W As New WaveIn(2, -2, "Stereo", 8000, 16, 0, 0, 160, Err)
+        Dim Process As MethodInfo = GetType(WaveIn).GetMethod("ProcessAudio", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim Kept = Function(Name As String) GetType(WaveIn).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(F) F.Name.EndsWith("$" & Name))
+        Dim SilentBlock As Object() = {New Short(159) {}, New Short(79) {}, 0, 0}
+        Dim MonitorSource As Boolean = Main.MonitorSource
+        Try
+            Main.MonitorSource = True
+            Process.Invoke(W, SilentBlock)
+            ' Ten blocks a second, so 20 minutes hold 12000 peaks; 11998 silent ones are kept.
+            Kept("AudioLevelClock").SetValue(W, 100000L)
+            Kept("AudioLevelLoopCount").SetValue(W, 1000L)
+            For Each Name As String In {"LeftDBPeakList", "RightDBPeakList"}
+                Dim Peaks As List(Of Integer) = CType(Kept(Name).GetValue(W), List(Of Integer))
+                Peaks.Clear()
+                Peaks.AddRange(Enumerable.Repeat(-96, 11998))
+            Next
+            Process.Invoke(W, SilentBlock)
+            Assert.Equal(0, W._AudioStateChange)
+            Process.Invoke(W, SilentBlock)
+            Assert.Equal(1, W._AudioStateChange)
+        Finally
+            Main.MonitorSource = MonitorSource
+            W.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' With no playback device, the playback test tone reports that the device did not open.
     ''' </summary>
     <Fact>

@@ -22,6 +22,8 @@ Public Class HelperRulesTests
         Assert.True(Legacy.General.NewerVersion("9", "9.0.1"))
         Assert.False(Legacy.General.NewerVersion("9.0", "9.0"))
         Assert.False(Legacy.General.NewerVersion("9.1", "9.0"))
+        Assert.False(Legacy.General.NewerVersion("9.3", "9.2.15"))
+        Assert.True(Legacy.General.NewerVersion("9.1", "9.1Build2"))
     End Sub
 
     <Fact>

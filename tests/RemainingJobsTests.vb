@@ -255,6 +255,7 @@ Public Class RemainingJobsTests
         Try
             Form.TrackBar13.Value = 10
             Assert.Equal(0, Form.TrackBar10.Value)
+            Assert.Equal(10, Main.TestToneFrequency)
             Assert.Equal(Main.TestToneFrequency, Form.TrackBar13.Value)
             Form.TrackBar13.Value = 20
             Assert.Equal(20, Main.TestToneFrequency)
@@ -262,6 +263,60 @@ Public Class RemainingJobsTests
         Finally
             StopProgram(Form)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A fine slider frequency between two coarse steps moves the coarse slider without being
+    ''' rounded to its step.
+    ''' </summary>
+    <Fact>
+    Public Sub FineToneSliderKeepsFrequenciesBetweenTheCoarseSteps()
+        Dim Form As FrmMain = Start()
+        Try
+            Form.TrackBar13.Value = 1226
+            Assert.Equal(24, Form.TrackBar10.Value)
+            Assert.Equal(1226, Main.TestToneFrequency)
+            Assert.Equal("1226", Form.Label99.Text)
+        Finally
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The web server's connection grid compares addresses by their octets in order (Mono's grid
+    ''' sort does not ask the grid's SortCompare handler, so the handler is called as .NET calls it).
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectionGridSortsAddressesInOrder()
+        Dim Form As FrmMain = Start()
+        Try
+            Dim Grid As DataGridView = Form.DataGridView10
+            Grid.Rows.Add(Now.ToString, "10.0.0.5", "80", "Test", "1")
+            Grid.Rows.Add(Now.ToString, "9.1.0.1", "80", "Test", "1")
+            Dim e As New DataGridViewSortCompareEventArgs(Grid.Columns("IP"), "10.0.0.5", "9.1.0.1", 0, 1)
+            GetType(FrmMain).GetMethod("DataGridView4_SortCompare", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, {Grid, e})
+            Assert.True(e.SortResult > 0)
+        Finally
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A performance graph narrowed by its window keeps only the readings its new width holds,
+    ''' so the newest reading is drawn at the right edge.
+    ''' </summary>
+    <Fact>
+    Public Sub NarrowedPerformanceGraphShowsTheNewestReadings()
+        Using G As New Graph With {.Width = 444, .Plot = True}
+            For i As Integer = 1 To 441
+                G.Value = 10
+            Next
+            G.Width = 200
+            G.Value = 90
+            Dim Readings As List(Of Integer) = CType(GetType(Graph).GetField("_List", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(G), List(Of Integer))
+            Assert.Equal(197, Readings.Count)
+            Assert.Equal(90, Readings.Last)
+        End Using
     End Sub
 
 End Class

@@ -280,6 +280,55 @@ Public Class ScannerTests
     End Sub
 
     ''' <summary>
+    ''' An older single lockout file, whose header is shorter than today's, keeps all its entries,
+    ''' also commented-out ones, when the program moves it to the two service files.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOlderLockoutFileKeepsItsEntries()
+        Dim Root As String = NewData()
+        File.WriteAllText(DataFile(Root, "Broadcast Lockout.txt"), "# BROADCAST LOCKOUT FILE (SOURCE CLIENT & WEB SERVER)" & vbCrLf & vbCrLf &
+            "# Add Frequencies, Talk Group ID's, or Channel Names not to broadcast." & vbCrLf & "# Don't use # pound character." & vbCrLf & vbCrLf &
+            "# EXAMPLES:" & vbCrLf & "# 484.5875" & vbCrLf & "# 4208" & vbCrLf & "# 0-01-002" & vbCrLf & "# 11Fh" & vbCrLf & "# Ontario PD" & vbCrLf & vbCrLf &
+            "4208" & vbCrLf & "# 4209 off" & vbCrLf & "Fire Dispatch")
+        Dim Form As FrmMain = StartIn(Root)
+        Try
+            Assert.Equal({"4208", "Fire Dispatch"}, Main.BroadcastLockoutListSC.ToArray)
+            Assert.Contains("# 4209 off", File.ReadAllText(DataFile(Root, "Broadcast Lockout - Web Server.txt")))
+        Finally
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Replies of rarer shapes: a D-layout service search names the service, a one-field STS
+    ''' reply leaves the rest of the poll standing, and waterfall band edges are read with a
+    ''' period decimal also where the locale's decimal is a comma.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiceSearchShortStatusAndWaterfallRepliesAreRead()
+        Dim Form As FrmMain = StartWith()
+        Dim Parse = Sub(Name As String, Args As Object()) GetType(FrmMain).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, Args)
+        Dim Culture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Try
+            Parse("ProcessRXData_GRE_D", {"-Service Search-" & Space(16) & "Police".PadRight(16) & "NFM  " & "154.4300".PadLeft(11) & Space(32) & "H" & Space(4)})
+            Assert.Equal("Police", Main.ScannerData1.ChannelName)
+            Assert.Equal("154.4300", Main.ScannerData1.Frequency)
+
+            Main.ScannerData1 = New ScannerData
+            Parse("ProcessRXData_Uniden_Common_HP", {"STS,NG" & vbCr & "GLG,01544300,NFM,0,64,County,Fire,Fire Dispatch,1,0,NONE,NONE,NONE" & vbCr})
+            Assert.Equal(String.Empty, Main.ScannerData1.AlertColor)
+
+            Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Parse("ExtractXMLData", {"<?xml version=""1.0"" encoding=""utf-8""?><ScannerInfo><WaterfallBand Lower=""154.5MHz"" Step=""6.25kHz"" /></ScannerInfo>", False, "", "", "", "", "", "", ""})
+            Assert.Equal(154500000.0, Main.ScannerData1.WaterfallBand_Lower)
+            Assert.Equal(6250.0, Main.ScannerData1.WaterfallBand_Step)
+        Finally
+            Thread.CurrentThread.CurrentCulture = Culture
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The raw-command tool sends the typed command and shows the answer; the polls with activity
     ''' go to "Scanner Data.txt".
     ''' </summary>
