@@ -76,7 +76,7 @@ Partial Public Class FrmMain
     ''' Holds the previous reply after any GRE reformatting. ProcessRXData compares against it so
     ''' the debug text box is rewritten only when the reply changes.
     ''' </summary>
-    Private rx_dataX As String
+    Private PreviousReply As String
 
     ''' <summary>
     ''' Parses one poll reply into ScannerData1, updates the lights and caption, logs activity, and
@@ -237,23 +237,21 @@ Partial Public Class FrmMain
         DisplayCustomCaption()
         ChangeIconActivity()
 
-        If rx_dataX <> rxReturnPoll Then
-            Dim x As String = rxReturnPoll.Replace(vbCr, vbCrLf)
-            Dim xxx As String = String.Empty
-            For Each xx As Char In x
+        If PreviousReply <> rxReturnPoll Then
+            Dim ShownText As String = String.Empty
+            For Each ReplyChar As Char In rxReturnPoll.Replace(vbCr, vbCrLf)
                 ' Control characters and codes above 126 are shown as text, for example Chr(2)
                 ' becomes "ASC(2)". CR and LF pass through so the line breaks stay visible.
-                If (Asc(xx) < CInt(Asc(Chr(31))) OrElse CInt(Asc(xx)) > CInt(Asc(Chr(126)))) AndAlso (Asc(xx) <> CInt(Asc(vbLf)) AndAlso Asc(xx) <> CInt(Asc(vbCr))) Then
-                    xxx += "ASC(" & Asc(xx) & ")"
+                If (Asc(ReplyChar) < 31 OrElse Asc(ReplyChar) > 126) AndAlso (Asc(ReplyChar) <> Asc(vbLf) AndAlso Asc(ReplyChar) <> Asc(vbCr)) Then
+                    ShownText += "ASC(" & Asc(ReplyChar) & ")"
                 Else
-                    xxx += xx
+                    ShownText += ReplyChar
                 End If
             Next
-            x = xxx
-            Test_TextBox20.Text = x
+            Test_TextBox20.Text = ShownText
         End If
 
-        rx_dataX = rxReturnPoll
+        PreviousReply = rxReturnPoll
 
         ' Both lockout flags are cleared on every poll, so a light stays on only while the current
         ' reply matches an entry.
