@@ -12,7 +12,7 @@ Partial Public Class FrmMain
     ''' Last activity state seen by ChangeIconActivity, kept so the icons are redrawn only when the
     ''' scanner's activity changes.
     ''' </summary>
-    Private gz As Boolean
+    Private LastIconActivity As Boolean
 
 #End Region
 
@@ -30,10 +30,11 @@ Partial Public Class FrmMain
 
 
     Private Sub ChangeIconActivity()
-        ' VB compares left to right, so this reads as (gz = Activity) = False. It is true only
-        ' when the stored state differs from the current one, e.g. gz False and Activity True.
-        If gz = ScannerData1.Activity = False Then ChangeFormIconDynamically()
-        gz = ScannerData1.Activity
+        ' VB compares left to right, so this reads as (LastIconActivity = Activity) = False. It is
+        ' true only when the stored state differs from the current one, e.g. LastIconActivity False
+        ' and Activity True.
+        If LastIconActivity = ScannerData1.Activity = False Then ChangeFormIconDynamically()
+        LastIconActivity = ScannerData1.Activity
     End Sub
 
     ''' <summary>
