@@ -276,7 +276,7 @@ Partial Public Class FrmMain
     ''' Custom sort for DataGridView10. The grid columns are looked up by index: cell 1 is the
     ''' fallback address text and cell 2 is the port.
     ''' </summary>
-    Private Sub DataGridView4_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles DataGridView10.SortCompare
+    Private Sub DataGridView10_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles DataGridView10.SortCompare
         Dim IPA As String 'Source Client/ WebServer / WaveInClient
         Dim IPB As String
         Dim IPANumeric As String
@@ -589,7 +589,7 @@ Partial Public Class FrmMain
         CheckBox12.Checked = URLAudioGain
     End Sub
 
-    Private Sub CheckBox15_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox12.CheckedChanged
+    Private Sub CheckBox12_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox12.CheckedChanged
         URLAudioGain = CheckBox12.Checked
         CheckBox102.Checked = URLAudioGain
     End Sub

@@ -294,7 +294,7 @@ Public Class RemainingJobsTests
             Grid.Rows.Add(Now.ToString, "10.0.0.5", "80", "Test", "1")
             Grid.Rows.Add(Now.ToString, "9.1.0.1", "80", "Test", "1")
             Dim e As New DataGridViewSortCompareEventArgs(Grid.Columns("IP"), "10.0.0.5", "9.1.0.1", 0, 1)
-            GetType(FrmMain).GetMethod("DataGridView4_SortCompare", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, {Grid, e})
+            GetType(FrmMain).GetMethod("DataGridView10_SortCompare", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, {Grid, e})
             Assert.True(e.SortResult > 0)
         Finally
             StopProgram(Form)
