@@ -6,18 +6,18 @@ Public Class PlayMP3_E
         IO.File.Delete(FileName)
         IO.File.WriteAllBytes(FileName, MP3Bytes)
 
-        Dim outputDevice As NAudio_1_7_3.Wave.IWavePlayer = Nothing
-        Dim audioFile As NAudio_1_7_3.Wave.AudioFileReader = Nothing
+        Dim outputDevice As NAudio.Wave.IWavePlayer = Nothing
+        Dim audioFile As NAudio.Wave.AudioFileReader = Nothing
 
         Try
-            outputDevice = New NAudio_1_7_3.Wave.WaveOut
-            audioFile = New NAudio_1_7_3.Wave.AudioFileReader(FileName)
+            outputDevice = New NAudio.Wave.WaveOut
+            audioFile = New NAudio.Wave.AudioFileReader(FileName)
 
             outputDevice.Init(audioFile)
             outputDevice.Play()
 
             ' Blocks until playback stops, pumping UI messages so the form keeps responding meanwhile.
-            While outputDevice.PlaybackState = NAudio_1_7_3.Wave.PlaybackState.Playing
+            While outputDevice.PlaybackState = NAudio.Wave.PlaybackState.Playing
                 Application.DoEvents()
             End While
         Finally

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports NAudio_1_7_3.Wave
+Imports NAudio.Wave
 
 Public Class PlayMP3_F
 
