@@ -205,8 +205,8 @@ Module Common_PS_RF
         End If
     End Function
 
-    Public Function FormatDuration(Now1 As Date) As String
-        Dim TimeSpan1 As TimeSpan = Now.Subtract(Now1)
+    Public Function FormatDuration(StartTime As Date) As String
+        Dim TimeSpan1 As TimeSpan = Now.Subtract(StartTime)
         Dim Duration As String
 
         If TimeSpan1.Days = 0 Then

@@ -26,13 +26,13 @@ Public Class FrmAutoDetectIPScanners
         Me.Top = Me.Top - 24
         Me.Height = Button1.Bottom + 50
     End Sub
-    Private bo As Boolean
+    Private AutoSearchDone As Boolean
     Private Sub FrmAutoDetectIPScanners_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
         ' Activated fires each time the form regains focus, so this flag limits the automatic
         ' search to the first activation.
-        If bo = False Then
+        If AutoSearchDone = False Then
             SearchScanner()
-            bo = True
+            AutoSearchDone = True
         End If
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -232,7 +232,6 @@ Public Class FrmAutoDetectIPScanners
                       End Sub)
 
         Catch ex As Exception
-            Dim ee = ex
         End Try
         If Count_C <> Count_B Then
             LogBuffer.Append("Count-C=" & Count_B & " Count-D=" & Count_C & vbNewLine)

@@ -204,7 +204,7 @@ Partial Public Class FrmMain
         ' for the state the form will open in.
         Me.WindowState = WindowState1
 
-        Form1_Resize(Nothing, Nothing)
+        FrmMain_Resize(Nothing, Nothing)
 
         ComboBox14.Text = TestToneType
         ComboBox11_SelectedIndexChanged(Nothing, Nothing)
@@ -248,7 +248,7 @@ Partial Public Class FrmMain
         MyTextBox3DBorder1.Text = ProgramDataFilesPath
         MyTextBox3DBorder6.Text = ProgramDataFilesPath
 
-        RadioButton25_Click(Nothing, Nothing)
+        RadioButton23_24_25_Click(Nothing, Nothing)
 
         GetAutoStart()
 
@@ -307,7 +307,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub Form1_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
+    Private Sub FrmMain_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         ' Pins the button inside the grid's top-right corner: a 400-wide grid and a 20-wide button
         ' give Left 381, one pixel in from the top.
         Button4.Left = DataGridView5.Width - Button4.Width + 1

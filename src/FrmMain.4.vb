@@ -496,7 +496,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub TrackBar1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar1.ValueChanged
 
-        LeftLineInLevelSC = CInt(TrackBar1.Value)
+        LeftLineInLevelSC = TrackBar1.Value
         SetLeftSideLable(LeftLineInLevelSC, Label10)
 
         ' Under Option Compare Text this Select Case ignores case. Any other service value mirrors
@@ -514,7 +514,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub TrackBar2_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar2.ValueChanged
 
-        RightLineInLevelSC = CInt(TrackBar2.Value)
+        RightLineInLevelSC = TrackBar2.Value
         SetLeftSideLable(RightLineInLevelSC, Label11)
 
         Select Case AudioTestService
@@ -530,7 +530,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub TrackBar3_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar3.ValueChanged
 
-        LeftLineInLevelWS = CInt(TrackBar3.Value)
+        LeftLineInLevelWS = TrackBar3.Value
         SetLeftSideLable(LeftLineInLevelWS, Label76)
 
         Select Case AudioTestService
@@ -565,11 +565,11 @@ Partial Public Class FrmMain
         Select Case AudioTestService
             Case "Source Client"
                 TrackBar1.Value = TrackBar5.Value
-                LeftLineInLevelSC = CInt(TrackBar1.Value)
+                LeftLineInLevelSC = TrackBar1.Value
                 Label10.Text = Label138.Text
             Case "Web Server"
                 TrackBar3.Value = TrackBar5.Value
-                LeftLineInLevelWS = CInt(TrackBar3.Value)
+                LeftLineInLevelWS = TrackBar3.Value
                 Label76.Text = Label138.Text
         End Select
 
@@ -582,11 +582,11 @@ Partial Public Class FrmMain
         Select Case AudioTestService
             Case "Source Client"
                 TrackBar2.Value = TrackBar6.Value
-                RightLineInLevelSC = CInt(TrackBar2.Value)
+                RightLineInLevelSC = TrackBar2.Value
                 Label11.Text = Label133.Text
             Case "Web Server"
                 TrackBar4.Value = TrackBar6.Value
-                RightLineInLevelWS = CInt(TrackBar4.Value)
+                RightLineInLevelWS = TrackBar4.Value
                 Label59.Text = Label133.Text
         End Select
 
@@ -599,7 +599,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub TrackBar7_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar7.ValueChanged
 
-        LeftSpeakerOut = CInt(TrackBar7.Value)
+        LeftSpeakerOut = TrackBar7.Value
         SetRightSideLable(LeftSpeakerOut, Label101)
 
         If CheckBox19.Checked Then
@@ -723,13 +723,13 @@ Partial Public Class FrmMain
                 If ComboBox3.Text <> "URL" Then
                     AudioControl3.Channels = ChannelsSC
                 Else
-                    CommonCommonSelectTestAudioControl()
+                    SelectTestAudioControlMono()
                 End If
             Case "Web Server"
                 If ComboBox7.Text <> "URL" Then
                     AudioControl3.Channels = ChannelsWS
                 Else
-                    CommonCommonSelectTestAudioControl()
+                    SelectTestAudioControlMono()
                 End If
         End Select
 
@@ -739,7 +739,7 @@ Partial Public Class FrmMain
     ''' The single-slider layout moves the remaining test slider, meter and labels down by 35 pixels
     ''' (40 to 75, 75 to 110, 29 to 64, 72 to 107) and hides the right-channel parts.
     ''' </summary>
-    Private Sub CommonCommonSelectTestAudioControl()
+    Private Sub SelectTestAudioControlMono()
 
         AudioControl3.Channels = "MonoBoth"
         TrackBar5.Top = 75

@@ -926,7 +926,7 @@ Partial Public Class FrmMain
 
 #Region "LinkLabel2_LinkClicked / LinkLabel4_LinkClicked - Open Link"
 
-    Private Sub LinkLabe_2_3_4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked, LinkLabel4.LinkClicked
+    Private Sub LinkLabel2_4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked, LinkLabel4.LinkClicked
 
         Try
             ' The link's LinkData is opened through the shell. Exceptions are swallowed, so a bad
@@ -941,7 +941,7 @@ Partial Public Class FrmMain
 
 #Region "Button12_Click/Button13_Click/Button15_Click - Windows Audio"
 
-    Private Sub Button_12_13_15_24_Click(sender As Object, e As EventArgs) Handles Button12.Click, Button13.Click, Button15.Click
+    Private Sub Button12_13_15_Click(sender As Object, e As EventArgs) Handles Button12.Click, Button13.Click, Button15.Click
         Try
             ' Windows versions with a major version below 6 start sndvol32; newer ones open the
             ' Sound control panel applet. Errors are swallowed here too.
@@ -960,11 +960,8 @@ Partial Public Class FrmMain
 
     Private Sub ComboBox14_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox14.SelectedIndexChanged
 
-        ' This handler is wired only to ComboBox14, so sender is ComboBox14. The selected text is
-        ' stored in TestToneType and written back to the box.
-        Dim ComboBox1 As ComboBox = CType(sender, ComboBox)
-
-        TestToneType = ComboBox1.Text
+        ' The selected text is stored in TestToneType and written back to the box.
+        TestToneType = ComboBox14.Text
         ComboBox14.Text = TestToneType
 
     End Sub

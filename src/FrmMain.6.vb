@@ -37,9 +37,7 @@ Partial Public Class FrmMain
         Try
             ' The whole response text from the public service is taken as the public address,
             ' without parsing or validation.
-            Dim PublicIPAddressresponse As String = Common_PS_RF.HTTPDownloadString(GetMyIPAddress, Nothing, Nothing)
-
-            PublicIPAddress = PublicIPAddressresponse
+            PublicIPAddress = Common_PS_RF.HTTPDownloadString(GetMyIPAddress, Nothing, Nothing)
 
         Catch ex As Exception
 
@@ -334,7 +332,7 @@ Partial Public Class FrmMain
         AudioScope4.LineColor = AudioScopeColor 'AudioScopeColor
     End Sub
 
-    Private Sub RadioButton15_16_17_18_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton19.CheckedChanged, RadioButton18.CheckedChanged, RadioButton17.CheckedChanged, RadioButton16.CheckedChanged, RadioButton15.CheckedChanged
+    Private Sub RadioButton15_16_17_18_19_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton19.CheckedChanged, RadioButton18.CheckedChanged, RadioButton17.CheckedChanged, RadioButton16.CheckedChanged, RadioButton15.CheckedChanged
         ' This handler runs for both the button that was unchecked and the one that was checked.
         ' The If chain reads whichever is checked now, so the final ScopeMode is right whatever
         ' order the events fire in. Only AudioScope4 is cleared for the new mode.
@@ -731,7 +729,7 @@ Partial Public Class FrmMain
         Certificates.NewOrRenewLetsEncryptCertificate()
     End Sub
 
-    Private Sub RadioButton25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton25.Click, RadioButton23.Click, RadioButton24.Click
+    Private Sub RadioButton23_24_25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton25.Click, RadioButton23.Click, RadioButton24.Click
 
         ' Exactly one of the three certificate panels is shown, matching the checked button.
         If RadioButton23.Checked Then
@@ -764,7 +762,7 @@ Partial Public Class FrmMain
         End If
         ' A doubled ampersand in the button caption shows a literal ampersand. The dialog title
         ' has no mnemonics, so it is turned back into a single one.
-        openFileDialog1.Title = CStr(Button70.Text.Replace("&&", "&"))
+        openFileDialog1.Title = Button70.Text.Replace("&&", "&")
         openFileDialog1.FileName = String.Empty
         ' These keys are queued before ShowDialog, which blocks until the dialog closes. They are
         ' handled by whichever window is active when they are processed, which is meant to be the
@@ -792,7 +790,7 @@ Partial Public Class FrmMain
         Else
             openFileDialog1.InitialDirectory = Path.GetDirectoryName(MyTextBox3DBorder5.Text)
         End If
-        openFileDialog1.Title = CStr(Button68.Text.Replace("&&", "&"))
+        openFileDialog1.Title = Button68.Text.Replace("&&", "&")
         ' Unlike the other certificate picker, this one fills in the current file name. The rest
         ' of the steps are the same.
         openFileDialog1.FileName = Path.GetFileName(MyTextBox3DBorder5.Text)

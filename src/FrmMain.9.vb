@@ -969,10 +969,10 @@ Partial Public Class FrmMain
                         Case "AUDIO SCOPE SHOW RED PEAK"
                             CheckBox4.Checked = (params = "True")
                         Case "AUDIO SCOPE FREQUENCY MARKER"
-                            ' Form1_Resize sets the slider's range from the scope's width; Load runs
+                            ' FrmMain_Resize sets the slider's range from the scope's width; Load runs
                             ' it after this, so it runs here first for the saved position to fit.
                             If IsNumericStr(params) Then
-                                Form1_Resize(Nothing, Nothing)
+                                FrmMain_Resize(Nothing, Nothing)
                                 TrackBar14.Value = CInt(params)
                             End If
                         Case "NOTCH FILTERS"

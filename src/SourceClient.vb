@@ -237,7 +237,7 @@ Public Class SourceClient : Implements IDisposable
 
     End Sub
 
-    Private MetaDataDataAudioSCb() As Byte
+    Private LastInBandMetaData() As Byte
 
     ''' <summary>
     ''' called to send audio to the server
@@ -280,10 +280,10 @@ Public Class SourceClient : Implements IDisposable
 
                         'in-band for broadcastify -new 10/19/2009
                         Dim MetaDataAudioSC As Byte() = Main.MetaDataBytesSC
-                        If ArraysEqual(MetaDataDataAudioSCb, MetaDataAudioSC) = True Then
+                        If ArraysEqual(LastInBandMetaData, MetaDataAudioSC) = True Then
                             MetaDataAudioSC = Encoding.ASCII.GetBytes(ChrW(CByte(0)))
                         Else
-                            MetaDataDataAudioSCb = MetaDataAudioSC
+                            LastInBandMetaData = MetaDataAudioSC
                         End If
 
                         AudioBuffer = CombineBytes(AudioBuffer, MetaDataAudioSC)

@@ -282,7 +282,7 @@ Public Class WaveIn
     End Sub
 
     Private Sub WaveProcess(ByVal Ptr As IntPtr)
-        Static ci As String
+        Static LastFilters As String
         Dim LeftDBPeak As Integer
         Dim RightDBPeak As Integer
 
@@ -307,12 +307,12 @@ Public Class WaveIn
         ' The notch filter is rebuilt only when the concatenated filter list changes. Static
         ' locals in an instance method belong to the instance, so the source client and web server
         ' each track their own.
-        If ci <> Filters Then
+        If LastFilters <> Filters Then
             If Notch1 IsNot Nothing Then
                 Notch1.Dispose()
                 Notch1 = Nothing
             End If
-            ci = Filters
+            LastFilters = Filters
             If FiltersList.Count > 0 Then
                 Notch1 = New NotchFilter(2, _SamplesPerSec, FiltersList)
             End If
@@ -874,7 +874,7 @@ Public Class WaveIn
         Static myStopWatch1 As New MyStopWatch
         ' Meter events are sent at most once per 50 stopwatch units, and only when a level changed
         ' or during audio tests.
-        If CDbl(myStopWatch1.Peek) > 50 Then
+        If myStopWatch1.Peek > 50 Then
             If LastLeftMeterLevel <> LeftMeterLevel OrElse LastRightMeterLevel <> RightMeterLevel OrElse (CaptureTestToneOn AndAlso AudioTestService = "Source Client" AndAlso _Type = 1) OrElse (CaptureTestToneOn AndAlso AudioTestService = "Web Server" AndAlso _Type = 2) Then
                 ' Payload: service, the two meter bar values (dB + 90, the form's meter scale:
                 ' it shows a meter value less 90 as dB), then the two indicator levels in dB.

@@ -393,7 +393,7 @@ Public Class DMGroupBox : Inherits GroupBox
         Me.Invalidate()
     End Sub
 
-    Private Sub groupBox1_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
+    Private Sub DMGroupBox_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         If IsDarkMode = True Then
             Dim box As GroupBox = TryCast(sender, GroupBox)
             ' The custom frame is drawn only in dark mode. Light mode keeps the standard group box
