@@ -456,8 +456,7 @@ Public Class AudioScope
         Else
 
             ' In block mode the array holds one value per bar instead of one per column.
-            Dim _un(BarMultiplier - 1) As Double
-            AbsoluteValues = _un
+            ReDim AbsoluteValues(BarMultiplier - 1)
 
             peak = 0.0#
             x = 0

@@ -135,7 +135,7 @@ Partial Public Class FrmMain
                     Call WriteStatusGrids_Logging_Common(Send(0), Send(1))
                 End If
 
-            Case 52 'Balloon Tip
+            Case UpdateGUICodes.BalloonTip
                 ' Data is a String array holding the title and the text.
                 Dim Tip As String() = TryCast(Data, String())
                 If Tip IsNot Nothing Then NotifyIcon1.ShowBalloonTip(0, Tip(0), Tip(1), ToolTipIcon.Warning)
@@ -163,29 +163,29 @@ Partial Public Class FrmMain
                 Select Case MeterData(0)
                     Case 1
                         If TabControl1.SelectedTab Is TabPage1 Then
-                            AudioMeter1.Value = CInt(MeterData(1))
-                            AudioMeter2.Value = CInt(MeterData(2))
-                            Label75.Text = CInt(MeterData(3)) & " dB"
-                            Label70.Text = CInt(MeterData(4)) & " dB"
+                            AudioMeter1.Value = MeterData(1)
+                            AudioMeter2.Value = MeterData(2)
+                            Label75.Text = MeterData(3) & " dB"
+                            Label70.Text = MeterData(4) & " dB"
 
                         ElseIf TabControl1.SelectedTab Is TabPage6 AndAlso AudioTestService = "Source Client" Then
-                            AudioMeter5.Value = CInt(MeterData(1))
-                            AudioMeter6.Value = CInt(MeterData(2))
-                            Label131.Text = CInt(MeterData(3)) & " dB"
-                            Label102.Text = CInt(MeterData(4)) & " dB"
+                            AudioMeter5.Value = MeterData(1)
+                            AudioMeter6.Value = MeterData(2)
+                            Label131.Text = MeterData(3) & " dB"
+                            Label102.Text = MeterData(4) & " dB"
                         End If
                     Case 2
                         If TabControl1.SelectedTab Is TabPage2 Then
-                            AudioMeter3.Value = CInt(MeterData(1))
-                            AudioMeter4.Value = CInt(MeterData(2))
-                            Label32.Text = CInt(MeterData(3)) & " dB"
-                            Label31.Text = CInt(MeterData(4)) & " dB"
+                            AudioMeter3.Value = MeterData(1)
+                            AudioMeter4.Value = MeterData(2)
+                            Label32.Text = MeterData(3) & " dB"
+                            Label31.Text = MeterData(4) & " dB"
 
                         ElseIf TabControl1.SelectedTab Is TabPage6 AndAlso AudioTestService = "Web Server" Then
-                            AudioMeter5.Value = CInt(MeterData(1))
-                            AudioMeter6.Value = CInt(MeterData(2))
-                            Label131.Text = CInt(MeterData(3)) & " dB"
-                            Label102.Text = CInt(MeterData(4)) & " dB"
+                            AudioMeter5.Value = MeterData(1)
+                            AudioMeter6.Value = MeterData(2)
+                            Label131.Text = MeterData(3) & " dB"
+                            Label102.Text = MeterData(4) & " dB"
                         End If
                 End Select
 
@@ -221,8 +221,8 @@ Partial Public Class FrmMain
                     Dim LP_Data As Integer() = TryCast(Data, Integer())
                     AudioMeter7.Value = LP_Data(0) 'L
                     AudioMeter8.Value = LP_Data(1) 'R
-                    Label89.Text = CInt(LP_Data(2)) & " dB" 'L
-                    Label88.Text = CInt(LP_Data(3)) & " dB" 'R
+                    Label89.Text = LP_Data(2) & " dB" 'L
+                    Label88.Text = LP_Data(3) & " dB" 'R
                 End If
 
             Case 124 'ClearControls        

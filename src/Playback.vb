@@ -343,7 +343,7 @@ Public Class PlaybackProcesser
         ' The cap follows the current loop rate. At 50 loops per second it is 60000 entries. Only
         ' one entry is removed per call, so after the rate drops the list shrinks gradually.
         If LeftDBPeaks.Count > PlayDetectLoopCountToSyncAudio * 1200 Then LeftDBPeaks.RemoveAt(0)  'save 20 minutes worth in array
-        Select Case CInt(Main.LevelMeters)
+        Select Case Main.LevelMeters
             ' Entries with index above the start are averaged, which gives loops * seconds + 1
             ' entries. Example: Count 100 at 50 loops per second for 1 second gives start 48, so
             ' indices 49 to 99 (51 entries). Setting 0 uses only the newest entry. A window longer
@@ -354,7 +354,7 @@ Public Class PlaybackProcesser
             Case 3 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 5) - 2 'adjust 5 seconds
             Case 4 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 600) - 2 'adjust 600 seconds
         End Select
-        Select Case CInt(Main.LevelIndicators)
+        Select Case Main.LevelIndicators
             Case 0 : LeftDBEndLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 second
             Case 1 : LeftDBEndLevel = CInt(LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 second
             Case 2 : LeftDBEndLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for current audio output
@@ -386,14 +386,14 @@ Public Class PlaybackProcesser
         ' The right history holds Doubles, but every value added is a whole dB figure.
         RightChartDBPeaks.Add(CDbl(RightDBPeak))
         If RightChartDBPeaks.Count > PlayDetectLoopCountToSyncAudio * 1200 Then RightChartDBPeaks.RemoveAt(0)  'save 20 minutes worth in array
-        Select Case CInt(Main.LevelMeters)
+        Select Case Main.LevelMeters
             Case 0 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 seconds
             Case 1 : LeftDBStartLevel = CInt(RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 seconds
             Case 2 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for previous audio output
             Case 3 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 5) - 2 'adjust 5 seconds
             Case 4 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 600) - 2 'adjust 600 seconds
         End Select
-        Select Case CInt(Main.LevelIndicators)
+        Select Case Main.LevelIndicators
             Case 0 : LeftDBEndLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 second
             Case 1 : LeftDBEndLevel = CInt(RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 second
             Case 2 : LeftDBEndLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for current audio output
@@ -418,7 +418,7 @@ Public Class PlaybackProcesser
         Static PreviousLeftDBPeakAverage As Integer
         ' GUI updates are throttled to one per 50 timer units. The timer is reset only when an
         ' update round runs.
-        If CDbl(ProcessAudioTimer2.Peek) > 50 Then
+        If ProcessAudioTimer2.Peek > 50 Then
 
             ' Raises when either average changed since the last round, or while a test tone is on.
             If Not (PreviousRightDBPeakAverage = LeftDBPeakAverage AndAlso PreviousLeftDBPeakAverage = RightDBPeakAverage AndAlso _
@@ -509,14 +509,14 @@ Public Class PlaybackProcesser
         LeftDBEndCircularCount = 0 : RightDBEndCircularCount = 0
         LeftDBPeaks.Add(LeftDBPeak)
         If LeftDBPeaks.Count > PlayDetectLoopCountToSyncAudio * 1200 Then LeftDBPeaks.RemoveAt(0)  'save 20 minutes worth in array
-        Select Case CInt(Main.LevelMeters)
+        Select Case Main.LevelMeters
             Case 0 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 seconds
             Case 1 : LeftDBStartLevel = CInt(LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 seconds
             Case 2 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for previous audio output
             Case 3 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 5) - 2 'adjust 5 seconds
             Case 4 : LeftDBStartLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 600) - 2 'adjust 600 seconds
         End Select
-        Select Case CInt(Main.LevelIndicators)
+        Select Case Main.LevelIndicators
             Case 0 : LeftDBEndLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 second
             Case 1 : LeftDBEndLevel = CInt(LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 second
             Case 2 : LeftDBEndLevel = LeftDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for current audio output
@@ -546,14 +546,14 @@ Public Class PlaybackProcesser
         LeftDBEndCircularCount = 0 : RightDBEndCircularCount = 0
         RightChartDBPeaks.Add(CDbl(RightDBPeak))
         If RightChartDBPeaks.Count > PlayDetectLoopCountToSyncAudio * 1200 Then RightChartDBPeaks.RemoveAt(0)  'save 20 minutes worth in array
-        Select Case CInt(Main.LevelMeters)
+        Select Case Main.LevelMeters
             Case 0 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 seconds
             Case 1 : LeftDBStartLevel = CInt(RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 seconds
             Case 2 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for previous audio output
             Case 3 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 5) - 2 'adjust 5 seconds
             Case 4 : LeftDBStartLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 600) - 2 'adjust 600 seconds
         End Select
-        Select Case CInt(Main.LevelIndicators)
+        Select Case Main.LevelIndicators
             Case 0 : LeftDBEndLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0) - 2  '0 second
             Case 1 : LeftDBEndLevel = CInt(RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 0.5)) - 2 ' 1/2 second
             Case 2 : LeftDBEndLevel = RightChartDBPeaks.Count - (PlayDetectLoopCountToSyncAudio * 1) - 2 'adjust 1 seconds to DBEnd for current audio output
@@ -577,7 +577,7 @@ Public Class PlaybackProcesser
         Static PreviousMonoDBPeak As Integer
         Static PreviousLeftDBPeakAverage As Integer
         Static PreviousRightDBPeakAverage As Integer
-        If CDbl(ProcessAudioTimer2.Peek) > 50 Then
+        If ProcessAudioTimer2.Peek > 50 Then
 
             ' Event 120 carries the mono level in both left slots and 0 in both right slots.
             If PreviousMonoDBPeak <> MonoDBLevel OrElse Main.CaptureTestToneOn OrElse _
@@ -606,7 +606,7 @@ Public Class PlaybackProcesser
             WaveOut1 = Nothing
         End If
         ' WAVE_MAPPER lets Windows choose the output device. 50 headers are prepared.
-        WaveOut1 = New WaveOut(CInt(Wave.WAVE_MAPPER), _SamplesPerSec, 50, ErrorRet)
+        WaveOut1 = New WaveOut(Wave.WAVE_MAPPER, _SamplesPerSec, 50, ErrorRet)
         If ErrorRet = True Then
             ' WaveOut1 is left Nothing, so AudioIn still computes levels but plays nothing.
             If Not WaveOut1 Is Nothing Then
