@@ -71,7 +71,7 @@ Public Class WaveOut
         Try
             ReDim _WaveHeader(_Buffers - 1)
             With _WaveFormat
-                .wFormatTag = 1
+                .wFormatTag = CShort(Wave.WAVE_FORMAT_PCM)
                 .nChannels = 2
                 .nSamplesPerSec = _SamplesPerSec
                 .wBitsPerSample = 16
@@ -81,7 +81,7 @@ Public Class WaveOut
                 .nBlockAlign = (.nChannels * (.wBitsPerSample / 8))
                 .nAvgBytesPerSec = (.nSamplesPerSec * .nBlockAlign)
             End With
-            _Result = Native.waveOutOpen(_WavePtr, _DeviceID, _WaveFormat, IntPtr.Zero, 0, 0)
+            _Result = Native.waveOutOpen(_WavePtr, _DeviceID, _WaveFormat, IntPtr.Zero, 0, Wave.CALLBACK_NULL)
             If _Result <> 0 Then Exit Sub
             _HeaderHandle = Runtime.InteropServices.GCHandle.Alloc(_WaveHeader, Runtime.InteropServices.GCHandleType.Pinned)
             For _CountBuffer = 0 To _Buffers - 1
