@@ -239,19 +239,6 @@ Partial Public Class FrmMain
         ChangeFormIconDynamically()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
-    Private Function IconFromBitmap(ByVal Bmp As Bitmap) As Icon
-        Dim hIcon As IntPtr = Bmp.GetHicon()
-        Try
-            Using Temp As Icon = System.Drawing.Icon.FromHandle(hIcon)
-                Return CType(Temp.Clone(), Icon)
-            End Using
-        Finally
-            DestroyIcon(hIcon)
-        End Try
-    End Function
-
     Private Sub ChangeFormIconDynamically()
         If ScannerData1.Activity = False Then
             Me.Icon = IconNonActivity

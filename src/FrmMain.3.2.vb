@@ -115,9 +115,6 @@ Partial Public Class FrmMain
         Dim newText As String
         Dim lines() As String
         Try
-            If Not File.Exists(AppPath() & "Channel Lookup.txt") Then
-                Main.ChannelLookupList.Clear()
-            End If
             If File.Exists(AppPath() & "Channel Lookup.txt") Then
                 lines = File.ReadAllLines(AppPath() & "Channel Lookup.txt")
                 Main.ChannelLookupList.Clear()
@@ -133,6 +130,8 @@ Partial Public Class FrmMain
                         End If
                     End If
                 Next
+            Else
+                Main.ChannelLookupList.Clear()
             End If
         Catch ex As Exception
 

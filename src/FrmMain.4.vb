@@ -402,8 +402,6 @@ Partial Public Class FrmMain
 
         Try
 
-            If Not File.Exists(ProgramDataFilesPath & "Channel Lookup.txt") Then ChannelLookupList.Clear()
-
             If File.Exists(ProgramDataFilesPath & "Channel Lookup.txt") Then
 
                 Dim Lines() As String
@@ -422,6 +420,8 @@ Partial Public Class FrmMain
                     End If
                 Next
 
+            Else
+                ChannelLookupList.Clear()
             End If
 
         Catch ex As Exception

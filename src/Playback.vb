@@ -11,6 +11,7 @@ Public Class Wave
     Public Const WAVE_MAPPER As Integer = -1
     Public Const WAVE_FORMAT_PCM As Integer = &H1
     Public Const WHDR_DONE As Integer = &H1
+    Public Const WHDR_INQUEUE As Integer = &H10
     Public Const WOM_DONE As Integer = &H3BD
     Public Const CALLBACK_NULL As Integer = &H0
     Public Const CALLBACK_WINDOW As Integer = &H10000
@@ -134,8 +135,8 @@ Public Class WaveOut
             _CountBuffer = 0
         End If
         If _WaveHeader(_CountBuffer).lpData = IntPtr.Zero Then Exit Sub
-        ' WHDR_INQUEUE (&H10): the device still holds this header, so its block cannot be reused yet.
-        If (_WaveHeader(_CountBuffer).dwFlags And &H10) <> 0 Then Exit Sub
+        ' The device still holds this header, so its block cannot be reused yet.
+        If (_WaveHeader(_CountBuffer).dwFlags And Wave.WHDR_INQUEUE) <> 0 Then Exit Sub
         Try
             Runtime.InteropServices.Marshal.Copy(Buffer, 0, _WaveHeader(_CountBuffer).lpData, Buffer.Length)
             ' The length is in bytes and each Short is two bytes. This replaces the 50000 set when

@@ -48,8 +48,8 @@ Public Class WaveOut
         If _WavePtr = IntPtr.Zero Then Exit Sub
         If _CountBuffer >= _Buffers Then _CountBuffer = 0
         If _WaveHeader(_CountBuffer).lpData = IntPtr.Zero Then Exit Sub
-        ' WHDR_INQUEUE (&H10): the device still holds this header, so its block cannot be reused yet.
-        If (_WaveHeader(_CountBuffer).dwFlags And &H10) <> 0 Then Exit Sub
+        ' The device still holds this header, so its block cannot be reused yet.
+        If (_WaveHeader(_CountBuffer).dwFlags And Wave.WHDR_INQUEUE) <> 0 Then Exit Sub
         If _WaveOutRunning = False Then Exit Sub
         Try
             ' Samples are interleaved left and right shorts, so the byte length is twice the
