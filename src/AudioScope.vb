@@ -513,6 +513,7 @@ Public Class AudioScope
                     _Yscale < 0 OrElse _
                     _Yscale = 0 Then
 
+                    _Yaxis = 0
                 Else
                     _Yaxis = _Yheight - CInt((peak - value) / _Yscale)
                 End If

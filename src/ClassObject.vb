@@ -20,8 +20,8 @@ Public Class PlayMP3_F
         Using stream As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(TempFile))
             Using reader As New Mp3FileReader(stream)
                 ' WaveChannel32 turns the MP3 samples into 32-bit float; the second and third
-                ' arguments are the volume and pan it applies to every sample.
-                Using channel As New WaveChannel32(reader, 0.1F, 1.0F)
+                ' arguments are the volume and pan it applies to every sample; pan 0 is centred.
+                Using channel As New WaveChannel32(reader, 0.1F, 0.0F)
                     Using player As New DirectSoundOut
                         player.Init(channel)
                         player.Play()

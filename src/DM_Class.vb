@@ -377,6 +377,13 @@ Public Class DMCheckedListBox
         Me.Invalidate()
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -462,6 +469,7 @@ Public Class DMComboBox
     Private _InnerBorderColor, _OuterBorderColor, _ArrowColor, _ButtonColor As Color
     Private _OverRegion As Boolean = False
     Private _DropDownButtonWidth As Integer
+    Private _Backbrush As IntPtr
 
     Public Sub New()
         SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
@@ -526,7 +534,6 @@ Public Class DMComboBox
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As Message)
-        Dim Backbrush As IntPtr
         ' In light mode every message goes to the native control unchanged.
         If Not Main.IsDarkMode Then
             MyBase.WndProc(m)
@@ -537,12 +544,14 @@ Public Class DMComboBox
         Try
         Select Case m.Msg
             ' For this message wParam is a device context. Its background is set to BackColor and
-            ' a brush of that colour is returned as the result.
+            ' a brush of that colour is returned as the result. The brush of the previous message
+            ' is deleted first, and the last one when the control is disposed.
             Case &H138
                 MyBase.WndProc(m)
                 SetBkColor(m.WParam, System.Drawing.ColorTranslator.ToWin32(Me.BackColor))
-                Backbrush = CreateSolidBrush(System.Drawing.ColorTranslator.ToWin32(Me.BackColor))
-                m.Result = Backbrush
+                If _Backbrush <> IntPtr.Zero Then DeleteObject(_Backbrush)
+                _Backbrush = CreateSolidBrush(System.Drawing.ColorTranslator.ToWin32(Me.BackColor))
+                m.Result = _Backbrush
             Case WM_PAINT
                 ' Simple style has no drop-down button, so it is left to native painting.
                 If Me.DropDownStyle <> ComboBoxStyle.Simple Then
@@ -655,6 +664,7 @@ Public Class DMComboBox
         If disposing AndAlso _Flag Then
             RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
         End If
+        If _Backbrush <> IntPtr.Zero Then DeleteObject(_Backbrush)
         MyBase.Dispose(disposing)
     End Sub
 
@@ -765,6 +775,13 @@ Public Class DMDataGrid : Inherits DataGrid
         DarkMode.SetWindowTheme(DGHSB.Handle, Main.IsDarkMode)
         DarkMode.SetWindowTheme(DGVSB.Handle, Main.IsDarkMode)
         Me.Invalidate()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _Flag Then
+            RemoveHandler Main.dmMain.DarkModeChangeEvent, AddressOf dmMain_DarkModeChangeEvent
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class

@@ -301,16 +301,14 @@ Partial Public Class FrmMain
 
                     Dim MyLine1 As String = "# Site Name=61464 Dispatch 1"
 
-                    ' Case-sensitive search. A differently cased Site Name line counts as missing,
-                    ' and the block is inserted.
-                    If strFileContents.IndexOf(MyLine1) < 0 Then
+                    Dim MyLine2 As String = "# ScannerTextTag This Text Tag Is Longer Then 15 Characters"
 
-                        Dim MyLine2 As String = "# ScannerTextTag This Text Tag Is Longer Then 15 Characters"
+                    ' Case-sensitive search. A differently cased Site Name line counts as missing,
+                    ' and the block is inserted. A file without the example line is left unchanged.
+                    If strFileContents.IndexOf(MyLine1) < 0 AndAlso strFileContents.IndexOf(MyLine2) >= 0 Then
 
                         ' The insert point is one character past the end of the example line,
-                        ' which is the CR of its line break. If the example line is absent,
-                        ' IndexOf gives -1 and the point becomes offset 59. A file shorter than
-                        ' that makes Insert throw, and the catch leaves the file unchanged.
+                        ' which is the CR of its line break.
                         strFileContents = strFileContents.Insert((strFileContents.IndexOf(MyLine2) + MyLine2.Length + 1), vbCrLf & vbCrLf & MyLine1 & vbCrLf & vbCrLf)
 
                         'WRITE FILE

@@ -13,8 +13,8 @@ Public Class PlayMP3_F
 
             Using rd As Mp3FileReader = New Mp3FileReader(ms)
 
-                ' Volume 0.1 and pan 1.0 are applied to the decoded stream.
-                Using wavStream As WaveChannel32 = New WaveChannel32(rd, 0.1F, 1.0F)
+                ' Volume 0.1 and pan 0.0 (centre) are applied to the decoded stream.
+                Using wavStream As WaveChannel32 = New WaveChannel32(rd, 0.1F, 0.0F)
                     ' Using blocks dispose the output first, then the stream, reader and buffer.
                     Using waveOut As DirectSoundOut = New DirectSoundOut()
                         waveOut.Init(wavStream)

@@ -34,7 +34,11 @@ Public Class UnhandledExceptionManager
 
         Catch 'last ditch
             Try
-                TakeScreenshotPrivate(General.AppPath & "UnhandledException.png")
+                ' A screenshot that fails again does not keep the error from the log and dialog.
+                Try
+                    TakeScreenshotPrivate(General.AppPath & "UnhandledException.png")
+                Catch
+                End Try
 
                 StrError = BuildStr(e.Exception.ToString, True)
                 General.FileWrite(General.AppPath & "UnhandledExceptionLog.txt", StrError, True)

@@ -1042,9 +1042,9 @@ Public Class WaveIn
                 _HeaderHandle.Free()
             End If
 
-            For _CountBuffer = 0 To _Buffers - 1
-                waveInUnprepareHeader(_WavePtr, _WaveHeader(_CountBuffer), Marshal.SizeOf(_WaveHeader(_CountBuffer)))
-                Marshal.FreeHGlobal(_WaveHeader(_CountBuffer).lpData)
+            For CountBuffer As Integer = 0 To _Buffers - 1
+                waveInUnprepareHeader(_WavePtr, _WaveHeader(CountBuffer), Marshal.SizeOf(_WaveHeader(CountBuffer)))
+                Marshal.FreeHGlobal(_WaveHeader(CountBuffer).lpData)
             Next
 
             waveInClose(_WavePtr)

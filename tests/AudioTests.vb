@@ -252,6 +252,34 @@ Public Class AudioTests
     End Sub
 
     ''' <summary>
+    ''' With auto scale on, the spectrum of silence after a loud block is drawn without bars.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoScaledSpectrumOfSilenceHasNoBars()
+        Dim Form As FrmMain = StartProgram()
+        Dim ScopeMode As Integer = Main.ScopeMode
+        Try
+            Form.TabControl1.SelectedTab = Form.TabPage1
+            Form.CheckBox3.Checked = True
+            Main.ScopeMode = 3
+            Dim Box As PictureBox = Form.AudioScope1.Controls.OfType(Of PictureBox).First
+            Dim BarPixels = Function(Level As Double) As Integer
+                                Form.UpdateGUI(122, New Object() {1, 8000, Enumerable.Repeat(Level, 512).ToArray, Enumerable.Repeat(Level, 512).ToArray})
+                                Using Bmp As New Bitmap(Box.Width, Box.Height)
+                                    Box.DrawToBitmap(Bmp, New Rectangle(0, 0, Box.Width, Box.Height))
+                                    Return (From x In Enumerable.Range(0, Bmp.Width) From y In Enumerable.Range(0, Bmp.Height)
+                                            Where Bmp.GetPixel(x, y).ToArgb = Form.AudioScope1.LineColor.ToArgb).Count
+                                End Using
+                            End Function
+            Assert.True(BarPixels(8000) > 0)
+            Assert.Equal(0, BarPixels(0))
+        Finally
+            Main.ScopeMode = ScopeMode
+            StopProgram(Form)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' With no playback device, the playback test tone reports that the device did not open.
     ''' </summary>
     <Fact>
