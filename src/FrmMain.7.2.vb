@@ -707,7 +707,7 @@ Partial Public Class FrmMain
                                 '    Use this to get the small Icon
                                 Main.SHGetFileInfo(ProcessFilename, CInt(0), sFile, System.Runtime.InteropServices.Marshal.SizeOf(sFile), &H101) 'SHGFI_ICON Or SHGFI_SMALLICON
                                 sWinIcon = CType(System.Drawing.Icon.FromHandle(sFile.hIcon).Clone(), Icon)
-                                DestroyIconHandle(sFile.hIcon)
+                                Native.DestroyIcon(sFile.hIcon)
                             End If
 
                             ' The icon is scaled to 20 by 20 to fit the 21-pixel rows. A process
@@ -716,12 +716,9 @@ Partial Public Class FrmMain
                             Using sourceBitmap As Bitmap = sWinIcon.ToBitmap()
                                 sNewIcon = New Bitmap(sourceBitmap, 20, 20)
                             End Using
-                            Dim sNewIconHandle As IntPtr = sNewIcon.GetHicon()
-                            Dim sScaledIcon As Icon = CType(System.Drawing.Icon.FromHandle(sNewIconHandle).Clone(), Icon)
-                            DestroyIconHandle(sNewIconHandle)
-                            sNewIcon.Dispose()
                             sWinIcon.Dispose()
-                            sWinIcon = sScaledIcon
+                            sWinIcon = General.IconFromBitmap(sNewIcon)
+                            sNewIcon.Dispose()
 
                             ' The value stored in the hidden column is the main window handle, not
                             ' the process ID.
@@ -734,8 +731,6 @@ Partial Public Class FrmMain
         Next
 
     End Sub
-
-    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
 
     Private Function GetWindowIcon(ByVal WindowHandle As IntPtr) As Icon
         ' Returns zero when the window has no small icon set. The caller then falls back to the
